@@ -318,6 +318,7 @@ Partial Class EMR_Investigation
     ''To create a Datatable with columns as defined for conatining data of pathology.
     Sub InitializeTable()
         Try
+            _dtPathology = New DataTable
             If _dtPathology.Columns.Count = 0 Then
                 _dtPathology.Columns.Add("Pdcode")
                 _dtPathology.Columns.Add("ItemSlno")

@@ -9,7 +9,6 @@ Imports System.Web.UI
 Partial Class EMR_Investigation
     Inherits System.Web.UI.Page
 
-    Private Shared _dtPathology As New DataTable
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim objGenFun As New GenFunction
         Dim ObjBLL As New Cylaza.Mediware.CAS.Domain.CeedBLL

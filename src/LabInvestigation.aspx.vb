@@ -578,7 +578,7 @@ Partial Class EMR_Investigation
                             _CEEDBLL.SaveCEEDLog(objComment, sxml)
                             Return False
                         End If
-                        Dim xmlDoc As New Xml.XmlDocument
+                        Dim xmlDoc As New System.Xml.XmlDocument
                         If Not IsNothing(CEEDERRDetail) Then
 
                             Dim objStream As IO.StreamWriter

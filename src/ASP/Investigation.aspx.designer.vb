@@ -12,7 +12,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidIndex As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidInserttemplate control.
@@ -21,7 +20,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidInserttemplate As Global.System.Web.UI.WebControls.Button
 
     '''<summary>
     '''hidPdCode control.
@@ -30,7 +28,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidPdCode As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''UpdatePanel1 control.
@@ -39,7 +36,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents UpdatePanel1 As Global.System.Web.UI.UpdatePanel
 
     '''<summary>
     '''hidProdesc control.
@@ -48,7 +44,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidProdesc As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidValidationMessage control.
@@ -57,7 +52,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidValidationMessage As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidSlno control.
@@ -66,7 +60,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidSlno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnDecimalVal control.
@@ -75,7 +68,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnDecimalVal As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnExtLabRequest control.
@@ -84,7 +76,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnExtLabRequest As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnDigitalPrint control.
@@ -93,7 +84,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnDigitalPrint As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnDraft control.
@@ -102,7 +92,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnDraft As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnPrevDraft control.
@@ -111,7 +100,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnPrevDraft As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''divLegendICDMap control.
@@ -120,7 +108,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divLegendICDMap As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     '''<summary>
     '''hdnShowHideRateField control.
@@ -129,7 +116,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnShowHideRateField As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnApplyAll control.
@@ -138,7 +124,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnApplyAll As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidIndex() As System.Web.UI.HtmlControls.HtmlInputHidden

@@ -11,7 +11,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents grdItemSelection As Global.System.Web.UI.WebControls.GridView
 
     '''<summary>
     '''Hidden1 control.
@@ -20,7 +19,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Hidden1 As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnInsuranceNo control.
@@ -29,7 +27,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnInsuranceNo As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnSchemeCode control.
@@ -38,7 +35,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnSchemeCode As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnRoomCode control.
@@ -47,7 +43,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnRoomCode As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnCVSlno control.
@@ -56,7 +51,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnCVSlno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnTRSlno control.
@@ -65,7 +59,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnTRSlno As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hdnBedCode control.
@@ -74,7 +67,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hdnBedCode As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidResultEntry control.
@@ -83,7 +75,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidResultEntry As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''hidDurationcheck control.
@@ -92,7 +83,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidDurationcheck As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     '''<summary>
     '''btnhidItemCommand control.
@@ -101,7 +91,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnhidItemCommand As Global.System.Web.UI.HtmlControls.HtmlInputButton
 
     '''<summary>
     '''hiddelecteditem control.
@@ -110,7 +99,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hiddelecteditem As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control39() As Global.System.Web.UI.WebControls.ImageButton

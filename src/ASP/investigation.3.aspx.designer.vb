@@ -449,7 +449,7 @@ Partial Public Class emr_investigation_aspx
         Dim __ctrl As Global.System.Web.UI.WebControls.BoundField
 
         __ctrl = New Global.System.Web.UI.WebControls.BoundField()
-        __ctrl.DataField = "Outlet"
+        __ctrl.DataField = "OutletCode"
         __ctrl.HeaderStyle.HorizontalAlign = Global.System.Web.UI.WebControls.HorizontalAlign.Left
         __ctrl.HeaderText = "Outlet"
         __ctrl.ItemStyle.Width = New Global.System.Web.UI.WebControls.Unit(13, Global.System.Web.UI.WebControls.UnitType.Percentage)

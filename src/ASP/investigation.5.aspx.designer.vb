@@ -18,7 +18,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''lblBilledAmt control.
     '''</summary>
-    Protected WithEvents lblBilledAmt As Global.System.Web.UI.WebControls.Label
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblTotalBilledAmt() As Global.System.Web.UI.WebControls.Label
@@ -37,7 +36,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''lblTotalBilledAmt control.
     '''</summary>
-    Protected WithEvents lblTotalBilledAmt As Global.System.Web.UI.WebControls.Label
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtUnbAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -54,7 +52,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtUnbAmtOther control.
     '''</summary>
-    Protected WithEvents txtUnbAmtOther As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtBilledAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -71,7 +68,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtBilledAmtOther control.
     '''</summary>
-    Protected WithEvents txtBilledAmtOther As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSchemeAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -88,7 +84,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtSchemeAmtOther control.
     '''</summary>
-    Protected WithEvents txtSchemeAmtOther As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSchemeAmount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -105,7 +100,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtSchemeAmount control.
     '''</summary>
-    Protected WithEvents txtSchemeAmount As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtTotalSchemeAmount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -122,7 +116,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtTotalSchemeAmount control.
     '''</summary>
-    Protected WithEvents txtTotalSchemeAmount As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdntimeperiod() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -138,7 +131,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''hdntimeperiod control.
     '''</summary>
-    Protected WithEvents hdntimeperiod As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Sub __BuildControl__control63(ByVal __ctrl As Global.System.Web.UI.Control)
@@ -405,7 +397,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''UpdatePanel2 control.
     '''</summary>
-    Protected WithEvents UpdatePanel2 As Global.System.Web.UI.UpdatePanel
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlcapMaxcreditLimit() As Global.System.Web.UI.HtmlControls.HtmlGenericControl
@@ -421,7 +412,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''capMaxcreditLimit control.
     '''</summary>
-    Protected WithEvents capMaxcreditLimit As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblMaxCreditLimit() As Global.System.Web.UI.WebControls.Label
@@ -439,7 +429,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''lblMaxCreditLimit control.
     '''</summary>
-    Protected WithEvents lblMaxCreditLimit As Global.System.Web.UI.WebControls.Label
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblProCount() As Global.System.Web.UI.WebControls.Label
@@ -457,7 +446,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''lblProCount control.
     '''</summary>
-    Protected WithEvents lblProCount As Global.System.Web.UI.WebControls.Label
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnProCount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -472,7 +460,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''hdnProCount control.
     '''</summary>
-    Protected WithEvents hdnProCount As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnCeed() As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -490,7 +477,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''btnCeed control.
     '''</summary>
-    Protected WithEvents btnCeed As Global.System.Web.UI.HtmlControls.HtmlButton
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnEmailReq() As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -513,7 +499,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''btnEmailReq control.
     '''</summary>
-    Protected WithEvents btnEmailReq As Global.System.Web.UI.HtmlControls.HtmlButton
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnShowPrint() As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -532,7 +517,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''btnShowPrint control.
     '''</summary>
-    Protected WithEvents btnShowPrint As Global.System.Web.UI.HtmlControls.HtmlButton
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtSave() As Global.System.Web.UI.WebControls.Button
@@ -550,7 +534,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''btSave control.
     '''</summary>
-    Protected WithEvents btSave As Global.System.Web.UI.WebControls.Button
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtCanceleAuth() As Global.System.Web.UI.WebControls.Button
@@ -569,7 +552,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''btCanceleAuth control.
     '''</summary>
-    Protected WithEvents btCanceleAuth As Global.System.Web.UI.WebControls.Button
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlconfirm_value() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -584,7 +566,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''confirm_value control.
     '''</summary>
-    Protected WithEvents confirm_value As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnprocdate() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -599,7 +580,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''hdnprocdate control.
     '''</summary>
-    Protected WithEvents hdnprocdate As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnToothNoEntry() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -614,7 +594,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''hdnToothNoEntry control.
     '''</summary>
-    Protected WithEvents hdnToothNoEntry As Global.System.Web.UI.HtmlControls.HtmlInputHidden
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControldivconfirmInsFile() As Global.System.Web.UI.HtmlControls.HtmlGenericControl
@@ -633,7 +612,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''divconfirmInsFile control.
     '''</summary>
-    Protected WithEvents divconfirmInsFile As Global.System.Web.UI.HtmlControls.HtmlGenericControl
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control199() As Global.System.Web.UI.WebControls.ListItem
@@ -696,7 +674,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''rbtnlrequesttype control.
     '''</summary>
-    Protected WithEvents rbtnlrequesttype As Global.System.Web.UI.WebControls.RadioButtonList
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSpecimen() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -713,7 +690,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtSpecimen control.
     '''</summary>
-    Protected WithEvents txtSpecimen As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtDiagnosis() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -731,7 +707,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtDiagnosis control.
     '''</summary>
-    Protected WithEvents txtDiagnosis As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtClinicaldetail() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -748,7 +723,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtClinicaldetail control.
     '''</summary>
-    Protected WithEvents txtClinicaldetail As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtRadioFindings() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -765,7 +739,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtRadioFindings control.
     '''</summary>
-    Protected WithEvents txtRadioFindings As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtPreoperative() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -782,7 +755,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''txtPreoperative control.
     '''</summary>
-    Protected WithEvents txtPreoperative As Global.System.Web.UI.HtmlControls.HtmlTextArea
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control203() As Global.System.Web.UI.WebControls.ListItem
@@ -832,7 +804,6 @@ Partial Public Class emr_investigation_aspx
     '''<summary>
     '''rbtnlPrevBiopsy control.
     '''</summary>
-    Protected WithEvents rbtnlPrevBiopsy As Global.System.Web.UI.WebControls.RadioButtonList
 
 End Class
 End Namespace

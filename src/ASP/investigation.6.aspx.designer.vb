@@ -17,7 +17,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtPrevBiopsy As Global.System.Web.UI.HtmlControls.HtmlTextArea
     
     '''<summary>
     '''rbtnlbiopsy control.
@@ -26,7 +25,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents rbtnlbiopsy As Global.System.Web.UI.WebControls.RadioButtonList
     
     '''<summary>
     '''txtBiopsyDetails control.
@@ -35,7 +33,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtBiopsyDetails As Global.System.Web.UI.HtmlControls.HtmlTextArea
     
     '''<summary>
     '''txtHaematology control.
@@ -44,7 +41,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtHaematology As Global.System.Web.UI.HtmlControls.HtmlTextArea
     
     '''<summary>
     '''txtothers control.
@@ -53,7 +49,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtothers As Global.System.Web.UI.HtmlControls.HtmlTextArea
     
     '''<summary>
     '''txtDatetime control.
@@ -62,7 +57,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtDatetime As Global.System.Web.UI.HtmlControls.HtmlInputText
     
     '''<summary>
     '''btnaddTemplate control.
@@ -71,7 +65,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnaddTemplate As Global.System.Web.UI.HtmlControls.HtmlInputButton
     
     '''<summary>
     '''btnSavePathRequest control.
@@ -80,7 +73,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnSavePathRequest As Global.System.Web.UI.HtmlControls.HtmlInputButton
     
     '''<summary>
     '''hidProcedureCode control.
@@ -89,7 +81,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidProcedureCode As Global.System.Web.UI.HtmlControls.HtmlInputHidden
     
     '''<summary>
     '''hidSerailNo control.
@@ -98,7 +89,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents hidSerailNo As Global.System.Web.UI.HtmlControls.HtmlInputHidden
     
     '''<summary>
     '''btnCloseRequest control.
@@ -107,7 +97,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnCloseRequest As Global.System.Web.UI.HtmlControls.HtmlInputButton
     
     '''<summary>
     '''btnDSUser control.
@@ -116,7 +105,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents btnDSUser As Global.System.Web.UI.HtmlControls.HtmlInputButton
     
     '''<summary>
     '''UpdatePanel4 control.
@@ -125,7 +113,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents UpdatePanel4 As Global.System.Web.UI.UpdatePanel
     
     '''<summary>
     '''txttemplateDesc control.
@@ -134,7 +121,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txttemplateDesc As Global.System.Web.UI.HtmlControls.HtmlInputText
     
     '''<summary>
     '''chkPrivateTemplate control.
@@ -143,7 +129,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents chkPrivateTemplate As Global.System.Web.UI.HtmlControls.HtmlInputCheckBox
     
     '''<summary>
     '''divAddTemplate control.
@@ -152,7 +137,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents divAddTemplate As Global.System.Web.UI.HtmlControls.HtmlGenericControl
     
     '''<summary>
     '''Laboratory control.
@@ -161,7 +145,6 @@ Partial Public Class emr_investigation_aspx
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents Laboratory As Global.System.Web.UI.HtmlControls.HtmlForm
 
     <DebuggerNonUserCode()>
     Private Function __BuildControltxtPrevBiopsy() As HtmlTextArea

@@ -1,0 +1,4 @@
+Namespace Cylaza.Mediware.CAS.Core
+    Public Class IPConsultDto
+    End Class
+End Namespace

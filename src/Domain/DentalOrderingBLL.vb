@@ -1,0 +1,4 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    Public Class DentalOrderingBLL
+    End Class
+End Namespace

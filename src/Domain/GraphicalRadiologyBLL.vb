@@ -1,0 +1,4 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    Public Class GraphicalRadiologyBLL
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    Public Class IPConsultBLL
+    End Class
+End Namespace
