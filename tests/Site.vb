@@ -23,10 +23,10 @@ Public Class Site
         Return Html
     End Function
 
-    ''' <summary>Opens the page for a visit: Type 1 (laboratory), today's date unless given, and any more query values.</summary>
-    Public Shared Function Open(visitNo As String, ptNo As String, Optional more As String = "", Optional visitDate As String = Nothing) As Site
+    ''' <summary>Opens the page for a visit: Type 1 (laboratory) and today's date unless given, and any more query values.</summary>
+    Public Shared Function Open(visitNo As String, ptNo As String, Optional more As String = "", Optional visitDate As String = Nothing, Optional type As Integer = 1) As Site
         Dim browser As New Site()
-        browser.Fetch("/EMR/Investigation.aspx?VisitNo=" & visitNo & "&pt_no=" & ptNo & "&DoCode=D001&Type=1&VisitDate=" &
+        browser.Fetch("/EMR/Investigation.aspx?VisitNo=" & visitNo & "&pt_no=" & ptNo & "&DoCode=D001&Type=" & type & "&VisitDate=" &
                    If(visitDate, Date.Today.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)) & more)
         Return browser
     End Function
@@ -79,7 +79,8 @@ Public Class Site
                 If change.Value Is Nothing Then form.Remove(change.Key) Else form(change.Key) = change.Value
             Next
         End If
-        Html = _client.PostAsync(Url, New FormUrlEncodedContent(form)).Result.Content.ReadAsStringAsync().Result
+        Dim body As String = String.Join("&", form.Select(Function(f) Net.WebUtility.UrlEncode(f.Key) & "=" & Net.WebUtility.UrlEncode(f.Value)))
+        Html = _client.PostAsync(Url, New StringContent(body, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result.Content.ReadAsStringAsync().Result
         Return Html
     End Function
 

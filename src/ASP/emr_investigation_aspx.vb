@@ -30,6 +30,8 @@ Namespace ASP
             ' This applies to the current request, so it is set on every construction, not only
             ' the first. The value is in seconds.
             Me.Server.ScriptTimeout = 30000000
+            ' Mono reads the pages settings only when it compiles a page's markup itself.
+            Me.EnableEventValidation = CType(Global.System.Web.Configuration.WebConfigurationManager.GetSection("system.web/pages"), Global.System.Web.Configuration.PagesSection).EnableEventValidation
         End Sub
 
         ''' <summary>

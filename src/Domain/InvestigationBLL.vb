@@ -36,19 +36,20 @@ Namespace Cylaza.Mediware.CAS.Domain
                                  insured As Boolean, search As String, schemeOnly As Boolean, opIp As String, deptWise As Boolean,
                                  insSlNo As String, icdCodes As List(Of String)) As DataTable
             Dim schemeRate As String = If(opIp = "I", "s.IPRATE", "s.OPRATE")
-            Dim rate As String = "IFNULL(" & schemeRate & ", " & If(opIp = "I", "p.PDN_IPRATE", "p.PDN_RATE") & ")"
+            Dim rate As String = "IFNULL(" & schemeRate & ", IFNULL(" & If(opIp = "I", "p.PDN_IPRATE", "p.PDN_RATE") & ", 0))"
             Dim args As New List(Of Object) From {doCode, schemeCode, CInt(type), If(insured, "I", "Y"), "%" & search & "%"}
             Dim icd As String = "''"
             If icdCodes IsNot Nothing AndAlso icdCodes.Count > 0 Then
                 icd = String.Join(",", icdCodes.Select(Function(c, n) "@p" & (args.Count + n)))
                 args.AddRange(icdCodes)
             End If
-            Dim procedures As String = "SELECT p.PD_CODE AS PdCode, p.PDC_DESC AS Description, p.CPT, p.OUTLET AS Outlet, p.OUTLETCODE AS OutletCode, " &
-                "p.TYPE AS Type, p.REPORTTYPE AS ReportType, IFNULL(p.PDN_REPEATDURATION, 0) AS Duration, p.TXN_SALPER AS TaxPer, p.TXN_CESSPER AS CessPer, " &
-                rate & " AS Rate, " & rate & " * p.TXN_SALPER / 100 AS taxAmount, " & rate & " * p.TXN_CESSPER / 100 AS CessAmount, " &
+            Dim procedures As String = "SELECT p.PD_CODE AS PdCode, p.PDC_DESC AS Description, IFNULL(p.CPT, '') AS CPT, IFNULL(p.OUTLET, '') AS Outlet, " &
+                "IFNULL(p.OUTLETCODE, '') AS OutletCode, p.TYPE AS Type, IFNULL(p.REPORTTYPE, '') AS ReportType, IFNULL(p.PDN_REPEATDURATION, 0) AS Duration, " &
+                "IFNULL(p.TXN_SALPER, 0) AS TaxPer, IFNULL(p.TXN_CESSPER, 0) AS CessPer, " & rate & " AS Rate, " &
+                rate & " * IFNULL(p.TXN_SALPER, 0) / 100 AS taxAmount, " & rate & " * IFNULL(p.TXN_CESSPER, 0) / 100 AS CessAmount, " &
                 "IFNULL(s.APPROVALREQ, 'N') AS ApprovalRequired, CASE WHEN s.COVERED = 'Y' THEN @p3 ELSE 'N' END AS Scheme, " &
-                "CASE WHEN s.COVERED = 'Y' THEN 'Y' ELSE 'N' END AS SchemeStatus, p.PGC_ORDERCHECKLIST AS pgc_OrderChecklist, " &
-                "p.PGC_CHECKLISTMANDAT AS pgc_checklistmandat, p.TESTGROUP AS testGroup, p.CO_CODE AS CoCode, 'N' AS Template, " &
+                "CASE WHEN s.COVERED = 'Y' THEN 'Y' ELSE 'N' END AS SchemeStatus, IFNULL(p.PGC_ORDERCHECKLIST, 'N') AS pgc_OrderChecklist, " &
+                "IFNULL(p.PGC_CHECKLISTMANDAT, 'N') AS pgc_checklistmandat, IFNULL(p.TESTGROUP, 'N') AS testGroup, IFNULL(p.CO_CODE, '') AS CoCode, 'N' AS Template, " &
                 "CASE WHEN f.PD_CODE IS NULL THEN 'N' ELSE 'Y' END AS Favourite, " &
                 "CASE WHEN EXISTS (SELECT 1 FROM ICDPROCMAP m WHERE m.PD_CODE = p.PD_CODE AND m.ICD_CODE IN (" & icd & ")) THEN 'Y' ELSE 'N' END AS ICDSuggsn " &
                 "FROM PROCEDURES p LEFT JOIN SCHEMEPROC s ON s.PD_CODE = p.PD_CODE AND s.SCHEME_CODE = @p1 " &
@@ -58,7 +59,9 @@ Namespace Cylaza.Mediware.CAS.Domain
             If deptWise Then procedures &= " AND p.DEPT_CODE = (SELECT DEPT_CODE FROM DOCTOR WHERE DO_CODE = @p0)"
             If schemeOnly Then procedures &= " AND s.COVERED = 'Y'"
             ' Templates are listed under All and Template: PdCode is the template's code and Template is Y.
-            Dim templates As String = "SELECT CAST(t.TM_CODE AS TEXT), t.TMC_DESC, '', '', '', 7, '', 0, 0, 0, 0, 0, 0, 'N', 'N', 'N', 'N', 'N', 'N', '', 'Y', 'N', 'N' " &
+            Dim templates As String = "SELECT CAST(t.TM_CODE AS TEXT) AS PdCode, t.TMC_DESC AS Description, '' AS CPT, '' AS Outlet, '' AS OutletCode, 7 AS Type, " &
+                "'' AS ReportType, 0 AS Duration, 0 AS TaxPer, 0 AS CessPer, 0 AS Rate, 0 AS taxAmount, 0 AS CessAmount, 'N' AS ApprovalRequired, 'N' AS Scheme, " &
+                "'N' AS SchemeStatus, 'N' AS pgc_OrderChecklist, 'N' AS pgc_checklistmandat, 'N' AS testGroup, '' AS CoCode, 'Y' AS Template, 'N' AS Favourite, 'N' AS ICDSuggsn " &
                 "FROM TEMPLATE t WHERE (t.DO_CODE = '' OR t.DO_CODE = @p0) AND t.TMC_DESC LIKE @p4"
             Dim sql As String
             Select Case CInt(type)
