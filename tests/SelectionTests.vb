@@ -48,7 +48,7 @@ Public Class SelectionTests
         Try
             Dim page = Site.Open("V001", "P001")
             Assert.Equal({"Complete Blood Count", "Histopathology Biopsy", "Lipid Profile"}, page.Rows("grdItemSelection"))
-            Assert.Equal(2, Regex.Matches(page.Html, "Suggestion_Bulb").Count)
+            Assert.Equal(2, Regex.Matches(page.Html, "title='Investigations mapped with ICD'").Count)
         Finally
             Db.Execute("UPDATE DOCTOR SET SHOWPROCVIAICD = 'N', SHOWALLINVGST = 'N'")
             Db.Execute("DELETE FROM ICDPROCMAP WHERE PD_CODE = 'L003'")
