@@ -224,7 +224,7 @@ Partial Class EMR_Investigation
                         drNew("ApprovalRequired") = CType(grdItem.Rows(i).FindControl("txtApprovalRequired"), HtmlInputHidden).Value
                         drNew("OutletCode") = CType(grdItem.Rows(i).FindControl("txtOutletCode"), HtmlInputHidden).Value
                         drNew("CPT") = CType(grdItem.Rows(i).FindControl("hidCPT"), HtmlInputHidden).Value
-                        drNew("Rate") = Val(grdItem.Rows(i).Cells(8).Text)
+                        drNew("Rate") = Val(CType(grdItem.Rows(i).FindControl("lblRate"), HtmlGenericControl).InnerText.Replace(",", ""))
                         drNew("TaxAmount") = Val(CType(grdItem.Rows(i).FindControl("hdnSelectedTaxAmount"), HtmlInputHidden).Value)
                         drNew("TaxPer") = Val(CType(grdItem.Rows(i).FindControl("hdnSelectedTaxPer"), HtmlInputHidden).Value)
                         drNew("CessPer") = Val(CType(grdItem.Rows(i).FindControl("hdnSelectedCessPer"), HtmlInputHidden).Value)
@@ -270,7 +270,7 @@ Partial Class EMR_Investigation
                         ' "PRslno" fills the "PRSlno" column.
                         drNew("PRslno") = CType(grdItem.Rows(i).FindControl("hdnPrSlno"), HtmlInputHidden).Value
                         drNew("Type") = CType(grdItem.Rows(i).FindControl("hdnProcType"), HtmlInputHidden).Value
-                        ' Replaces the cell-8 rate read above, so the rate typed in the row is
+                        ' Replaces the listed rate read above, so the rate typed in the row is
                         ' what the rebound grid shows.
                         drNew("Rate") = CType(grdItem.Rows(i).FindControl("txtRate"), HtmlInputText).Value
                         drNew("ReportType") = CType(grdItem.Rows(i).FindControl("hdnReportType"), HtmlInputHidden).Value
