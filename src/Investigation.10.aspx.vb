@@ -133,7 +133,7 @@ Partial Class EMR_Investigation
                 dr("ReportType") = CType(grdItem.Rows(i).FindControl("hdnReportType"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                 dr("OPC_APPReqRequest") = "N"
 
-                If CType(grdItem.Rows(i).FindControl("txtfuturedate"), System.Web.UI.HtmlControls.HtmlInputText).Style("display") = "none" Then
+                If CType(grdItem.Rows(i).FindControl("txtfuturedate"), System.Web.UI.HtmlControls.HtmlInputText).Attributes("style").Contains("display:none") Then
                     dr("IsFutureRequest") = "false"
                     dr("RequestedDate") = ""
                 Else

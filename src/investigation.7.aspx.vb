@@ -408,11 +408,11 @@ Partial Class EMR_Investigation
                                 ' yet future, so it becomes a future request for tomorrow. A
                                 ' visible box switches it back to a current request.
                                 If currentRow.RowIndex = dt And hdnApplyAll.Value <> "Y" Then
-                                    ' Style reads the attributes the control keeps in view state
+                                    ' The style attribute is the one the control keeps in view state
                                     ' from the last server render, not changes made in the
                                     ' browser. The toggle therefore follows the display state the
                                     ' previous bind wrote.
-                                    If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Style("display") = "none" Then
+                                    If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Attributes("style").Contains("display:none") Then
                                         drwgrd.Item("IsFutureRequest") = "true"
                                         drwgrd.Item("RequestedDate") = ""
                                         ' Tomorrow is taken from the server clock, so a click on
@@ -431,7 +431,7 @@ Partial Class EMR_Investigation
                                 Else
                                     ' Rows other than the clicked one, and every row when
                                     ' apply-all is set, keep the state their date box shows.
-                                    If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Style("display") = "none" Then
+                                    If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Attributes("style").Contains("display:none") Then
                                         drwgrd.Item("IsFutureRequest") = "false"
                                         drwgrd.Item("RequestedDate") = ""
                                     Else
@@ -447,7 +447,7 @@ Partial Class EMR_Investigation
                                 drwgrd.Item("Billed") = "Y"
                                 drwgrd.Item("Status") = CType(grdItem.Rows(dt).FindControl("hdnStatus"), HtmlControls.HtmlInputHidden).Value
 
-                                If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Style("display") = "none" Then
+                                If CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Attributes("style").Contains("display:none") Then
                                     drwgrd.Item("IsFutureRequest") = "false"
                                     drwgrd.Item("RequestedDate") = ""
                                 Else
@@ -679,7 +679,7 @@ Partial Class EMR_Investigation
                             drwgrd.Item("OPC_APPReqRequest") = IIf(CType(grdItem.Rows(idx).FindControl("chkAppReq"), HtmlControls.HtmlInputCheckBox).Checked, "Y", "N")
                             ' A hidden date box means a current request; a visible one means
                             ' future, whatever text it holds.
-                            If CType(grdItem.Rows(idx).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Style("display") = "none" Then
+                            If CType(grdItem.Rows(idx).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Attributes("style").Contains("display:none") Then
                                 drwgrd.Item("IsFutureRequest") = "false"
                                 drwgrd.Item("RequestedDate") = ""
 
