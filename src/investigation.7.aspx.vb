@@ -657,7 +657,6 @@ Partial Class EMR_Investigation
                     dtItem.Columns.Add("testGroup")
                     For idx = 0 To (grdItem.Rows.Count - 1)
                         hdnStatus = CType(grdItem.Rows(idx).FindControl("hdnStatus"), HtmlControls.HtmlInputHidden)
-                        If currentRow.RowIndex <> idx Or hdnStatus.Value = "Saved" Then
                             drwgrd = dtItem.NewRow()
                             drwgrd.Item("PdCode") = CType(grdItem.Rows(idx).FindControl("txtPdCode"), HtmlControls.HtmlInputHidden).Value
                             drwgrd.Item("Description") = CType(grdItem.Rows(idx).FindControl("divItem"), HtmlControls.HtmlGenericControl).InnerText
@@ -739,7 +738,6 @@ Partial Class EMR_Investigation
                             drwgrd.Item("pgc_checklistmandat") = CType(grdItem.Rows(idx).FindControl("hdnChecklistmandat"), HtmlControls.HtmlInputHidden).Value ''added for order checklist
                             drwgrd.Item("testGroup") = CType(grdItem.Rows(idx).FindControl("hdntestGroup"), HtmlControls.HtmlInputHidden).Value
                             dtItem.Rows.Add(drwgrd)
-                        End If
 
                     Next
                     dtItem.AcceptChanges()
