@@ -14,7 +14,7 @@ if [ -n "$need" ]; then
 fi
 (cd src && npm install --no-audit --no-fund --silent)
 dotnet build src/App.vbproj -nologo -v quiet
-mkdir -p run
+mkdir -p run src/XML
 bash deploy/stop.sh >/dev/null 2>&1 || true
 sed -e "s#ROOT#$ROOT#g" -e "s#PORT#$PORT#g" deploy/nginx.conf > run/nginx.conf
 MONO_IOMAP=all nohup fastcgi-mono-server4 /applications=/:"$ROOT" /socket=unix:"$PWD/run/mono.sock" /printlog=false \

@@ -725,7 +725,7 @@ Partial Class EMR_Investigation
                     End If
 
                     If EnableWinsoft = "Y" Then
-                        RunScript("ShowSuccess('" & stremc & "');", False)
+                        RunScript("ShowSuccess('" & HttpUtility.JavaScriptStringEncode(stremc) & "');", False)
                         If Len(stremc) > 4000 Then
                             _CEEDBLL.SaveCEEDLog(objComment, Left(stremc, 3999))
 
@@ -735,7 +735,7 @@ Partial Class EMR_Investigation
 
                     ElseIf EnableCeed = "Y" Then
                         If IsNothing(sxml) Then
-                            RunScript("ShowSuccess('" & stremc & "');", False)
+                            RunScript("ShowSuccess('" & HttpUtility.JavaScriptStringEncode(stremc) & "');", False)
                             If Len(stremc) > 4000 Then
                                 _CEEDBLL.SaveCEEDLog(objComment, Left(stremc, 3999))
 
