@@ -38,14 +38,18 @@ Public Class AddItemTests
     Public Sub WithinTheRepeatIntervalTheAddAsksAndOnlyYesAdds()
         Db.Execute("UPDATE INVESTIGATION SET BILLDATE = @p0 WHERE PD_CODE = 'L001' AND VISIT_NO = 'V001'",
                    Date.Now.AddDays(-2).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture))
-        Dim page = Site.Open("V001", "P001")
-        Add(page, 0)
-        Assert.Contains("ShowDialogforTestperiod('L001');", page.Html)
-        Assert.Equal(2, page.Rows("grdItem").Count)
-        Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "No"}})
-        Assert.Equal(2, page.Rows("grdItem").Count)
-        Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "Yes"}})
-        Assert.Equal({"Complete Blood Count", "Chest X-Ray", "Complete Blood Count"}, page.Rows("grdItem"))
+        Try
+            Dim page = Site.Open("V001", "P001")
+            Add(page, 0)
+            Assert.Contains("ShowDialogforTestperiod('L001');", page.Html)
+            Assert.Equal(2, page.Rows("grdItem").Count)
+            Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "No"}})
+            Assert.Equal(2, page.Rows("grdItem").Count)
+            Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "Yes"}})
+            Assert.Equal({"Complete Blood Count", "Chest X-Ray", "Complete Blood Count"}, page.Rows("grdItem"))
+        Finally
+            Db.Execute("UPDATE INVESTIGATION SET BILLDATE = '13/12/2026 09:30:00 AM' WHERE PD_CODE = 'L001' AND VISIT_NO = 'V001'")
+        End Try
     End Sub
 
     <Fact>
