@@ -119,22 +119,20 @@ Public Module Db
     Private ReadOnly File As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "src", "App_Data", "emr.db"))
 
     Public Function Execute(sql As String, ParamArray args() As Object) As Integer
-        Using con As New SqliteConnection("Data Source=" & File & ";Version=3;"), cmd As New SqliteCommand(sql, con)
-            con.Open()
-            For i As Integer = 0 To args.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, args(i))
-            Next
-            Return cmd.ExecuteNonQuery()
-        End Using
+        Return Run(sql, args, Function(cmd) cmd.ExecuteNonQuery())
     End Function
 
     Public Function Scalar(sql As String, ParamArray args() As Object) As Object
+        Return Run(sql, args, Function(cmd) cmd.ExecuteScalar())
+    End Function
+
+    Private Function Run(Of T)(sql As String, args() As Object, action As Func(Of SqliteCommand, T)) As T
         Using con As New SqliteConnection("Data Source=" & File & ";Version=3;"), cmd As New SqliteCommand(sql, con)
             con.Open()
             For i As Integer = 0 To args.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, args(i))
             Next
-            Return cmd.ExecuteScalar()
+            Return action(cmd)
         End Using
     End Function
 End Module
