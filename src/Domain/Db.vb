@@ -51,9 +51,10 @@ Namespace Cylaza.Mediware.CAS.Domain
                 End While
                 Dim dt As New DataTable
                 For i As Integer = 0 To rd.FieldCount - 1
+                    Dim column As Integer = i
                     Dim t As Type = rd.GetFieldType(i)
                     If t Is Nothing OrElse t Is GetType(Object) Then
-                        Dim first = rows.Select(Function(r) r(i)).FirstOrDefault(Function(v) v IsNot Nothing AndAlso Not IsDBNull(v))
+                        Dim first = rows.Select(Function(r) r(column)).FirstOrDefault(Function(v) v IsNot Nothing AndAlso Not IsDBNull(v))
                         t = If(first Is Nothing, GetType(String), first.GetType())
                     End If
                     dt.Columns.Add(rd.GetName(i), t)
