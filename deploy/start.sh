@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Installs what is missing, builds, and starts nginx + fastcgi-mono-server4 on 127.0.0.1 in the background.
-# The database (src/App_Data/emr.db) is made at first use. PORT (default 8080) picks the port.
+# The first request makes the database (src/App_Data/emr.db) when it is absent. PORT (default 8080) picks the port.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 ROOT="$PWD/src"
@@ -23,4 +23,6 @@ echo $! > run/mono.pid
 for _ in $(seq 50); do [ -S run/mono.sock ] && break; sleep 0.2; done
 chmod 666 run/mono.sock
 nginx -c "$PWD/run/nginx.conf"
+# The first request makes the database when it is absent (the sign-in reads the users).
+curl -sf -o /dev/null --retry 20 --retry-connrefused --retry-delay 1 "http://127.0.0.1:$PORT/Login.aspx"
 echo "http://127.0.0.1:$PORT/EMR/Investigation.aspx?VisitNo=V001&pt_no=P001&DoCode=D001&VisitDate=$(date +%d/%m/%Y)&Type=1"

@@ -127,7 +127,7 @@ Public Module Db
     End Function
 
     Private Function Run(Of T)(sql As String, args() As Object, action As Func(Of SqliteCommand, T)) As T
-        Using con As New SqliteConnection("Data Source=" & File & ";Version=3;"), cmd As New SqliteCommand(sql, con)
+        Using con As New SqliteConnection("Data Source=" & File & ";Version=3;FailIfMissing=True;"), cmd As New SqliteCommand(sql, con)
             con.Open()
             For i As Integer = 0 To args.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, args(i))
