@@ -2,11 +2,7 @@ Namespace Cylaza.Mediware.CAS.Domain
     ''' <summary>Insurance claim checks: the claim XML sent to the services, and the log of what they answered.</summary>
     Public Class CeedBLL
         Public Function LoadResponse(ptNo As String, doCode As String, visitNo As String) As DataTable
-            Dim dt As DataTable = Db.Query("SELECT CLD_EDTDATE, CLC_MSG FROM CEEDLOG WHERE PT_NO = @p0 AND DO_CODE = @p1 AND VISIT_NO = @p2 ORDER BY ROWID", ptNo, doCode, visitNo)
-            For Each r As DataRow In dt.Rows
-                r("CLD_EDTDATE") = Date.ParseExact(r("CLD_EDTDATE").ToString(), "yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
-            Next
-            Return dt
+            Return Db.Query("SELECT CLD_EDTDATE, CLC_MSG FROM CEEDLOG WHERE PT_NO = @p0 AND DO_CODE = @p1 AND VISIT_NO = @p2 ORDER BY ROWID", ptNo, doCode, visitNo)
         End Function
 
         Public Sub SaveCEEDLog(consult As OpConsultDto, message As String)
