@@ -395,7 +395,7 @@ Partial Class EMR_Investigation
                 grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
             Else
                 grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()
-                RunScript("$('#grdItem_txtQty_" & grdItem.Rows.Count - 1 & "').select();", False)
+                RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").ClientID & "').select();", False)
             End If
 
 

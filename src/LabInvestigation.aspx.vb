@@ -213,7 +213,7 @@ Partial Class EMR_Investigation
                         objGen.RunScript(Me, "ShowError('Warning','Quantity cannot be zero')", False)
                         RunScript("setDatePicker();", False)
                         CType(grdItem.Rows(iIndex).FindControl("txtQty"), HtmlInputText).Focus()
-                        RunScript("$('#grdItem_txtQty_" & iIndex & "').select();", False)
+                        RunScript("$('#" & grdItem.Rows(iIndex).FindControl("txtQty").ClientID & "').select();", False)
                         Return False
                     End If
                     invstgtn.Quantity = Val(CType(grdItem.Rows(iIndex).FindControl("txtQty"), HtmlInputText).Value)

@@ -516,12 +516,11 @@ Partial Class EMR_Investigation
                     grdItem.DataBind()
 
 
-                    ' The new row was added last, so it is the last grid row. These client IDs
-                    ' assume the grdItem_<control>_<index> pattern.
+                    ' The new row was added last, so it is the last grid row.
                     If CType(grdSelectRow.FindControl("hdnChecklistmandatItem"), HtmlInputHidden).Value = "Y" Then
 
                         RunScript("$('#divOverlayAdvice').show();$('.lblCheclistHead').text('Checklist for " + HttpUtility.JavaScriptStringEncode(CType(grdSelectRow.FindControl("divItem"), HtmlGenericControl).InnerText.Trim) + "')", False)
-                        RunScript("$('#grdItem_divRadChecklist_" & grdItem.Rows.Count - 1 & "').show();", False)
+                        RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("divRadChecklist").ClientID & "').show();", False)
 
                         RunScript("Adjustpathology();setDatePicker();", False)
                     End If
@@ -533,7 +532,7 @@ Partial Class EMR_Investigation
                             grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
                         Case Else
                             grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()
-                            RunScript("$('#grdItem_txtQty_" & grdItem.Rows.Count - 1 & "').select();", False)
+                            RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").ClientID & "').select();", False)
                     End Select
 
                     CreditStaus = "Y"

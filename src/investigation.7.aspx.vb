@@ -747,10 +747,8 @@ Partial Class EMR_Investigation
                     RunScript("setDatePicker();", False)
                     RunScript("setminimumDate();", False)
 
-                    ' The selector relies on the generated client id grdItem_txtQty_ plus the row
-                    ' index, so renaming the grid or the box breaks it. irow is the clicked row's
-                    ' index, read before the rebind.
-                    RunScript("$('#grdItem_txtQty_" & irow & "').focusTextToEnd();", True)
+                    ' irow is the clicked row's index, read before the rebind.
+                    RunScript("$('#" & grdItem.Rows(irow).FindControl("txtQty").ClientID & "').focusTextToEnd();", True)
 
                     ' Server-side focus on the same row's quantity box after the rebind.
                     DirectCast(grdItem.Rows(currentRow.RowIndex).FindControl("txtQty"), HtmlControls.HtmlInputText).Focus()
@@ -887,7 +885,7 @@ Partial Class EMR_Investigation
                     ' JavaScriptStringEncode escapes the item description, so a quote in it cannot
                     ' end the single-quoted string in the script.
                     RunScript("$('#divOverlayAdvice').show();$('.lblCheclistHead').text('Checklist for " + System.Web.HttpUtility.JavaScriptStringEncode(CType(grdItem.Rows(currentRow.RowIndex).FindControl("divItem"), HtmlControls.HtmlGenericControl).InnerText.Trim()) + "')", False)
-                    RunScript("$('#grdItem_divRadChecklist_" & currentRow.RowIndex & "').show();", False)
+                    RunScript("$('#" & grdItem.Rows(currentRow.RowIndex).FindControl("divRadChecklist").ClientID & "').show();", False)
                     RunScript("Adjustpathology();", False)
                     ' A control with Visible set to False is not rendered, so the show() script
                     ' only finds the checklist once this is set. The script runs in the browser

@@ -43,8 +43,9 @@ Public Class EditRowTests
     Public Sub TheRadiologyChecklistOpensForItsRowAndKeepsWhatIsFilled()
         Dim page = Site.Open("V001", "P001")
         page.Post(page.FieldName("grdItem", "btnRadChecklist", 1) & ".x")
-        Assert.Contains("$('#grdItem_divRadChecklist_1').show();", page.Html)
-        Assert.Contains("id=""grdItem_ctl03_divRadChecklist_1""", page.Html)
+        Dim shown As Match = Regex.Match(page.Html, "\$\('#(grdItem_\w*divRadChecklist_1)'\)\.show\(\);")
+        Assert.True(shown.Success, "No script shows the row's checklist")
+        Assert.Contains("id=""" & shown.Groups(1).Value & """", page.Html)
         page.Post(page.FieldName("grdItem", "btnhidQtyChange", 1), New Dictionary(Of String, String) From {
             {page.FieldName("grdItem", "hdnIVContrast", 1), "Y"}, {page.FieldName("grdItem", "txtMannitol", 1), "100 ml"}})
         Assert.Equal("Y", page.Value("grdItem_ctl03_hdnIVContrast_1"))
