@@ -336,10 +336,6 @@ Partial Class EMR_Investigation
                         hidDurationcheck.Value = "0"
                         hidResultEntry.Value = "0"
 
-                        lblBilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
-                        lblUnbilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
-                        txtSchemeAmount.Value = FormatNumber(0, Convert.ToInt32(_decimalCount))
-
 
                     Else
                         If hidValidationMessage.Value <> "" Then
@@ -351,6 +347,9 @@ Partial Class EMR_Investigation
                     End If
 
                 Next
+                lblBilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
+                lblUnbilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
+                txtSchemeAmount.Value = FormatNumber(0, Convert.ToInt32(_decimalCount))
                 grdItem.DataSource = dtRes
                 grdItem.DataBind()
                 If hidValidationMessage.Value <> "" Then

@@ -59,6 +59,9 @@ Public Class SaveTests
         page = Site.Open("V003", "P003", type:=0)
         Add(page, "Test panel")
         Assert.Equal({"Complete Blood Count", "Chest X-Ray"}, page.Rows("grdItem"))
+        Add(page, "Test panel")
+        page.Post("target:btSave")
+        Assert.Equal({"Complete Blood Count", "Chest X-Ray"}, Site.Open("V003", "P003").Rows("grdItem"))
     End Sub
 
     <Fact>

@@ -223,7 +223,7 @@ Namespace Cylaza.Mediware.CAS.Domain
             Dim values As Object() = {item.ProcedureCode, item.ItemSlno, item.Quantity, item.Rate, item.Tooth, Unquote(item.Remarks), If(item.sInsured = "", "N", item.sInsured),
                                       If(item.ApprovalRequired, "Y", "N"), item.AppReqrequest, future, requested, priority, item.OutletCode, item.ExternalLabCode,
                                       item.DocRateEdited, item.UserCode, If(hoCode, "").ToString(), opnKey, ipNo, ptNo, visitNo, doCode, approval}
-            If prSlno = "" Then
+            If prSlno = "" OrElse prSlno = "0" Then
                 Db.Execute("INSERT INTO INVESTIGATION (PD_CODE, ITEMSLNO, QTY, RATE, TOOTH, REMARKS, SCHEME, APPROVALREQUIRED, APPREQREQUEST, FUTUREDATE, " &
                            "REQUESTEDDATE, PRIORITY, OUTLETCODE, LB_CODE, DOCRATEEDITED, USER_CODE, HO_CODE, OPN_KEY, IP_NO, PT_NO, VISIT_NO, DO_CODE, APPROVALSTATUS, " &
                            "BILLED, EXCLUDECREDITLIMIT, ORDER_DATE) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, " &
