@@ -422,6 +422,7 @@ Partial Class EMR_Investigation
             gvc = Session("GridSelEventArg")
             hdnICDProMapBool.Value = True
             grdItemSelection_RowCommand(gvSender, gvc)
+            UpdatePanel2.Update()
 
         Catch ex As Exception
             Me._genFun.AddToLogFile("Method : " + GetCurrentMethod().Name + " , " + "Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
@@ -436,6 +437,7 @@ Partial Class EMR_Investigation
             gvc = Session("TempAddEvent")
             hdnICDProMapBool.Value = True
             hidInserttemplate_Click(gvSender, gvc)
+            UpdatePanel2.Update()
 
         Catch ex As Exception
             Me._genFun.AddToLogFile("Method : " + GetCurrentMethod().Name + " , " + "Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")

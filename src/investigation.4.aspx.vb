@@ -423,11 +423,6 @@ Partial Class EMR_Investigation
 
                     dtDataNew.AcceptChanges()
 
-                    ' Totals are zeroed with _decimalCount decimals; a count of 2 gives "0.00".
-                    Me.lblBilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
-                    Me.lblUnbilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
-                    Me.txtSchemeAmount.Value = FormatNumber(0, Convert.ToInt32(_decimalCount))
-
                     ' Only items with a positive hdnDuration are checked. A null or zero
                     ' PDN_REPEATDURATION, or a null Billdate, skips the check.
                     If Val(CType(grdSelectRow.FindControl("hdnDuration"), HtmlInputHidden).Value) > 0 Then
@@ -512,6 +507,10 @@ Partial Class EMR_Investigation
 
                     End If
 
+                    ' Totals are zeroed with _decimalCount decimals; a count of 2 gives "0.00".
+                    Me.lblBilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
+                    Me.lblUnbilledAmt.Text = FormatNumber(0, Convert.ToInt32(_decimalCount))
+                    Me.txtSchemeAmount.Value = FormatNumber(0, Convert.ToInt32(_decimalCount))
                     grdItem.DataSource = dtDataNew
                     grdItem.DataBind()
 

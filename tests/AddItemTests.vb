@@ -49,6 +49,7 @@ Public Class AddItemTests
             Assert.Equal(2, page.Rows("grdItem").Count)
             Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "No"}})
             Assert.Equal(2, page.Rows("grdItem").Count)
+            Assert.Equal("126.00", page.Value("lblUnbilledAmt"))
             Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "Yes"}})
             Assert.Equal({"Complete Blood Count", "Chest X-Ray", "Complete Blood Count"}, page.Rows("grdItem"))
         Finally
@@ -80,8 +81,9 @@ Public Class AddItemTests
             Add(page, 1)
             Assert.Contains("DisplayUnmappedICDProcAlert();", page.Html)
             Assert.Equal(2, page.Rows("grdItem").Count)
-            page.Post("target:btnAddUnmappedICDProc")
+            page.Post("target:btnAddUnmappedICDProc", panel:="UpdatePanel1")
             Assert.Equal({"Complete Blood Count", "Chest X-Ray", "Lipid Profile"}, page.Rows("grdItem"))
+            Assert.Equal("1", page.Value("grdItem_ctl04_txtQty_2"))
         Finally
             Db.Execute("UPDATE DOCTOR SET SHOWPROCVIAICD = 'N'")
         End Try

@@ -59,9 +59,14 @@ Public Class Site
     ''' <summary>
     ''' Posts the form back. trigger is a submit control's name (a button, or an image button with ".x"), or
     ''' "target:NAME" for a __doPostBack event; changes overrides or adds fields (Nothing removes one).
+    ''' With a panel, it is that UpdatePanel's partial postback, and the response is the delta of the panels it refreshes.
     ''' </summary>
-    Public Function Post(trigger As String, Optional changes As Dictionary(Of String, String) = Nothing, Optional argument As String = "") As String
+    Public Function Post(trigger As String, Optional changes As Dictionary(Of String, String) = Nothing, Optional argument As String = "", Optional panel As String = Nothing) As String
         Dim form = Fields()
+        If panel IsNot Nothing Then
+            form("ScriptManager1") = panel & "|" & trigger.Replace("target:", "")
+            form("__ASYNCPOST") = "true"
+        End If
         For Each key In form.Keys.Where(Function(k) k.EndsWith("$btnhidQtyChange") OrElse k.EndsWith("$btnhidToothChange")).ToList()
             form.Remove(key)
         Next
@@ -80,7 +85,9 @@ Public Class Site
             Next
         End If
         Dim body As String = String.Join("&", form.Select(Function(f) Net.WebUtility.UrlEncode(f.Key) & "=" & Net.WebUtility.UrlEncode(f.Value)))
-        Html = _client.PostAsync(Url, New StringContent(body, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result.Content.ReadAsStringAsync().Result
+        Dim request As New HttpRequestMessage(HttpMethod.Post, Url) With {.Content = New StringContent(body, Text.Encoding.UTF8, "application/x-www-form-urlencoded")}
+        If panel IsNot Nothing Then request.Headers.Add("X-MicrosoftAjax", "Delta=true")
+        Html = _client.SendAsync(request).Result.Content.ReadAsStringAsync().Result
         Return Html
     End Function
 
