@@ -39,6 +39,20 @@ Public Class AddItemTests
     End Sub
 
     <Fact>
+    Public Sub UnderAllWithATemplateListedFirstAProcedureKeepsItsTaxFractions()
+        Db.Execute("INSERT INTO TEMPLATE (TM_CODE, TMC_DESC, DO_CODE) VALUES (90, 'Fever panel', '')")
+        Try
+            Dim page = Site.Open("V001", "P001", type:=0)
+            Assert.Equal("90", page.Value("grdItemSelection_ctl02_hdnPdCode_0"))
+            Add(page, 4)
+            Assert.Equal("Lipid Profile", page.Rows("grdItem")(2))
+            Assert.Equal("210.80", page.Value("lblUnbilledAmt"))
+        Finally
+            Db.Execute("DELETE FROM TEMPLATE WHERE TM_CODE = 90")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WithinTheRepeatIntervalTheAddAsksAndOnlyYesAdds()
         Db.Execute("UPDATE INVESTIGATION SET BILLDATE = @p0 WHERE PD_CODE = 'L001' AND VISIT_NO = 'V001'",
                    Date.Now.AddDays(-2).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture))

@@ -60,7 +60,7 @@ Namespace Cylaza.Mediware.CAS.Domain
             If schemeOnly Then procedures &= " AND s.COVERED = 'Y'"
             ' Templates are listed under All and Template: PdCode is the template's code and Template is Y.
             Dim templates As String = "SELECT CAST(t.TM_CODE AS TEXT) AS PdCode, t.TMC_DESC AS Description, '' AS CPT, '' AS Outlet, '' AS OutletCode, 7 AS Type, " &
-                "'' AS ReportType, 0 AS Duration, 0 AS TaxPer, 0 AS CessPer, 0 AS Rate, 0 AS taxAmount, 0 AS CessAmount, 'N' AS ApprovalRequired, 'N' AS Scheme, " &
+                "'' AS ReportType, 0.0 AS Duration, 0.0 AS TaxPer, 0.0 AS CessPer, 0.0 AS Rate, 0.0 AS taxAmount, 0.0 AS CessAmount, 'N' AS ApprovalRequired, 'N' AS Scheme, " &
                 "'N' AS SchemeStatus, 'N' AS pgc_OrderChecklist, 'N' AS pgc_checklistmandat, 'N' AS testGroup, '' AS CoCode, 'Y' AS Template, 'N' AS Favourite, 'N' AS ICDSuggsn " &
                 "FROM TEMPLATE t WHERE (t.DO_CODE = '' OR t.DO_CODE = @p0) AND t.TMC_DESC LIKE @p4"
             Dim sql As String
