@@ -94,7 +94,7 @@ Partial Class EMR_Investigation
                 objGenFunction.ConvertToDate(Request("VisitDate"), visitDate, "dd/MM/yyyy")
                 ' Orders coming from "INS" add no insured amount to the total.
                 If Request("OrderFrom") <> "INS" Then
-                    InsuredAmount = objInvestigationBLL.GetInsuredAmount("LAB", Request("VisitNo"), Request("PtNo"), Request("DoCode"))
+                    InsuredAmount = objInvestigationBLL.GetInsuredAmount("LAB", Request("VisitNo"), Request("Pt_no"), Request("DoCode"))
                 End If
 
                 ' Val stops at the first non-numeric character, so commas are stripped first:

@@ -311,7 +311,7 @@ Partial Class EMR_Investigation
             RunScript("Adjustpathology();", False)
         Catch ex As Exception
             genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
-
+            RunScript("ShowError('Error','Failed to Add Pathology Request.');", False)
         End Try
 
     End Sub

@@ -83,7 +83,7 @@ Partial Class EMR_Investigation
                         txtDatetime.Value = newDateAndTime.ToString("dd/MM/yyyy hh:mm tt", System.Globalization.CultureInfo.InvariantCulture)
                     End If
                 Else
-                    txtDatetime.Value = DateTime.Now.ToString("dd/MM/yyyy hh:mm", System.Globalization.CultureInfo.InvariantCulture)
+                    txtDatetime.Value = DateTime.Now.ToString("dd/MM/yyyy hh:mm tt", System.Globalization.CultureInfo.InvariantCulture)
                 End If
             Else
                 ClearpathRequestForm()
@@ -254,6 +254,8 @@ Partial Class EMR_Investigation
 
                 oGenfun.RunScript(Me, "$('#btnCeed').css('display', '');", True)
                 oGenfun.RunScript(Me, "Blink();", True)
+                RunScript("ShowError('Error','Failed to Cancel eAuthorization');")
+                Return False
             End Try
             If iResult = 0 Then
                 RunScript("ShowError('Error','" & System.Web.HttpUtility.JavaScriptStringEncode(ResponseString) & "');")

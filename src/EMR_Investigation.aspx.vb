@@ -88,7 +88,7 @@ Partial Class EMR_Investigation
                         RunScript("$('#chkWhatsappToPatient').prop('checked',false);", True)
                     End If
                 Else
-                    RunScript("$('#txtPatMailID').val('');$('#txtPatMailID').attr('data-email','');$('#txtMobileNo').val('');$('#txtPatMailID').attr('data-mobno','');", True)
+                    RunScript("$('#txtPatMailID').val('');$('#txtPatMailID').attr('data-email','');$('#txtMobileNo').val('');$('#txtMobileNo').attr('data-mobno','');", True)
                 End If
 
                 LoadInvestigations()

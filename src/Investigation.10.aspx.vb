@@ -390,11 +390,13 @@ Partial Class EMR_Investigation
             dblType = (Val(Request("Type")))
 
 
-            If dblType = 1 OrElse dblType = 2 Then
-                grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
-            Else
-                grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()
-                RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").ClientID & "').select();", False)
+            If grdItem.Rows.Count > 0 Then
+                If dblType = 1 OrElse dblType = 2 Then
+                    grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
+                Else
+                    grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()
+                    RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").ClientID & "').select();", False)
+                End If
             End If
 
 
@@ -402,6 +404,7 @@ Partial Class EMR_Investigation
         Catch ex As Exception
             Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " + GetCurrentMethod().Name + " , " + "Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Failed to Add Template.');", False)
         End Try
 
     End Sub

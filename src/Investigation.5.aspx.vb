@@ -159,7 +159,7 @@ Partial Class EMR_Investigation
 
                                 ' The email is written to both the value and data-email, so the
                                 ' client can tell an edited address from the stored one.
-                                RunScript("$('#txtLabmailID').val('" & dtexLbl.Rows(0)("LBC_EMAIL").ToString & "');$('#txtLabmailID').attr('data-email','" & dtexLbl.Rows(0)("LBC_EMAIL").ToString & "');", True)
+                                RunScript("$('#txtLabmailID').val('" & HttpUtility.JavaScriptStringEncode(dtexLbl.Rows(0)("LBC_EMAIL").ToString) & "');$('#txtLabmailID').attr('data-email','" & HttpUtility.JavaScriptStringEncode(dtexLbl.Rows(0)("LBC_EMAIL").ToString) & "');", True)
 
                             Else
                                 ' With no external lab record, both are cleared so an address from

@@ -286,11 +286,13 @@ Partial Class EMR_Investigation
                     ' every row, so the value set while binding the last row is the one shown.
                     If Not String.IsNullOrEmpty(Val(txtUnbAmtOther.Value) <> 0 AndAlso Val(lblUnbilledAmt.Text) <> 0) Then
                         If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
+                        If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
                         lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
                     End If
 
                     If Not String.IsNullOrEmpty(Val(txtBilledAmtOther.Value) <> 0 AndAlso Val(lblBilledAmt.Text) <> 0) Then
                         If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
+                        If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
                         lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
                     End If
 
@@ -304,10 +306,14 @@ Partial Class EMR_Investigation
                 Else
 
                     If Not String.IsNullOrEmpty(Val(txtUnbAmtOther.Value) <> 0 AndAlso Val(lblUnbilledAmt.Text) <> 0) Then
+                        If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
+                        If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
                         lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
                     End If
 
                     If Not String.IsNullOrEmpty(Val(txtBilledAmtOther.Value) <> 0 AndAlso Val(lblBilledAmt.Text) <> 0) Then
+                        If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
+                        If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
                         lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
                     End If
 

@@ -144,7 +144,7 @@ Partial Class EMR_Investigation
                         End If
                     Else
                         ''Get Checklimit for insurance patient
-                        InsuredAmount = _InvestigationBLL.GetInsuredAmount("LAB", Request("VisitNo"), Request("PtNo"), Request("DoCode"))
+                        InsuredAmount = _InvestigationBLL.GetInsuredAmount("LAB", Request("VisitNo"), Request("Pt_no"), Request("DoCode"))
 
                         totalAmount = Val(txtTotalSchemeAmount.Value.Replace(",", "")) + Val(InsuredAmount)
 

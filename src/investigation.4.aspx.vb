@@ -432,7 +432,7 @@ Partial Class EMR_Investigation
                         dttestdetails = ObjInvsBll.CheckProcedureTimePeriod(CType(e.CommandArgument, String), Request("DoCode"), Request("Pt_No"), "", "")
 
                         If dttestdetails.Rows.Count > 0 Then
-                            If Not IsDBNull(dttestdetails.Rows(0)("PDN_REPEATDURATION")) And Val(dttestdetails.Rows(0)("PDN_REPEATDURATION")) <> 0 Then
+                            If Not IsDBNull(dttestdetails.Rows(0)("PDN_REPEATDURATION")) AndAlso Val(dttestdetails.Rows(0)("PDN_REPEATDURATION")) <> 0 Then
                                 If Not IsDBNull(dttestdetails.Rows(0)("Billdate")) Then
                                     ' An empty hdntimeperiod means the user has not answered yet.
                                     ' The dialog is queued and the handler leaves before DataBind,

@@ -278,8 +278,7 @@ Partial Class EMR_Investigation
                     If currentRow.RowIndex > 1 Then
                         grdItem.Rows(currentRow.RowIndex - 1).FindControl("txtRemarks").Focus()
                     End If
-                    ' When every row was dropped, no count script is sent and the footer keeps its
-                    ' earlier number.
+                    ' When every row was dropped, the footer count goes to 0.
                     If dtItem.Rows.Count > 0 Then
                         ' On RemoveItem the procedure count in the footer was not reducing, as dtItem still holds the removed item
                         'Adding condion to verfiy status <>'Removed'
@@ -301,6 +300,8 @@ Partial Class EMR_Investigation
                             DecimalCnt = "0"
                             RunScript("$('#lblProCount').text('" + DecimalCnt + "');", False)
                         End If
+                    Else
+                        RunScript("$('#lblProCount').text('0');", False)
                     End If
                     ' Binding replaces the row markup, so the client date pickers and minimum
                     ' dates are set up again after every rebuild.
@@ -392,6 +393,7 @@ Partial Class EMR_Investigation
                             drwgrd.Item("FUTUREDATE") = CType(grdItem.Rows(dt).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Value
                             drwgrd.Item("PRSlno") = CType(grdItem.Rows(dt).FindControl("hdnPrSlno"), HtmlControls.HtmlInputHidden).Value
                             drwgrd.Item("Type") = CType(grdItem.Rows(dt).FindControl("hdnProcType"), HtmlControls.HtmlInputHidden).Value
+                            drwgrd.Item("ReportType") = CType(grdItem.Rows(dt).FindControl("hdnReportType"), HtmlControls.HtmlInputHidden).Value
                             ' Here and in QtyChange, the approval request comes from the chkAppReq
                             ' box as "Y" or "N". RemoveItem copies the hidden hdnApprReqRequest
                             ' instead.
@@ -687,7 +689,7 @@ Partial Class EMR_Investigation
                                 If CType(grdItem.Rows(idx).FindControl("hdnReqestedDate"), HtmlControls.HtmlInputHidden).Value <> "" Then
                                     drwgrd.Item("RequestedDate") = CType(grdItem.Rows(idx).FindControl("hdnReqestedDate"), HtmlControls.HtmlInputHidden).Value
                                 Else
-                                    drwgrd.Item("Billed") = CType(grdItem.Rows(idx).FindControl("txtBilledStatus"), HtmlControls.HtmlInputHidden).Value
+                                    drwgrd.Item("RequestedDate") = ""
                                 End If
 
                             End If

@@ -19,6 +19,10 @@ Partial Class EMR_Investigation
             If Request("OPIP") = "IP" Or Request("OPIP") = "DS" Then
                 Dim objIpDischargeBLL As New IPDischargeBLL
                 Dim strErrorMessage As String = objIpDischargeBLL.CheckDischarge(Request("IPNo"))
+                If strErrorMessage = "" Then
+                    RunScript("ShowError('Warning','Entry allowed only after patient discharge.');", False)
+                    Exit Sub
+                End If
                 SaveDischargeInvestigation()
             Else
                 SaveInvestigation()
@@ -27,8 +31,9 @@ Partial Class EMR_Investigation
             ApprovalReqdChangeRights()
 
         Catch ex As Exception
-            ' The exception is logged with the request URL and not rethrown.
+            ' The exception is logged with the request URL and shown, not rethrown.
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Failed to Save Investigation');", False)
         End Try
     End Sub
 

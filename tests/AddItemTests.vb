@@ -66,7 +66,13 @@ Public Class AddItemTests
             Assert.Equal("126.00", page.Value("lblUnbilledAmt"))
             Add(page, 0, New Dictionary(Of String, String) From {{"hdntimeperiod", "Yes"}})
             Assert.Equal({"Complete Blood Count", "Chest X-Ray", "Complete Blood Count"}, page.Rows("grdItem"))
+
+            page = Site.Open("V001", "P001")
+            Db.Execute("UPDATE PROCEDURES SET PDN_REPEATDURATION = NULL WHERE PD_CODE = 'L001'")
+            Add(page, 0)
+            Assert.Equal(3, page.Rows("grdItem").Count)
         Finally
+            Db.Execute("UPDATE PROCEDURES SET PDN_REPEATDURATION = 7 WHERE PD_CODE = 'L001'")
             Db.Execute("UPDATE INVESTIGATION SET BILLDATE = '13/12/2026 09:30:00 AM' WHERE PD_CODE = 'L001' AND VISIT_NO = 'V001'")
         End Try
     End Sub

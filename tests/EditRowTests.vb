@@ -12,6 +12,12 @@ Public Class EditRowTests
         Assert.Equal({"Complete Blood Count"}, page.Rows("grdItem"))
         Assert.Contains("$('#lblProCount').text('1');", page.Html)
         Assert.Equal("0.00", page.Value("lblUnbilledAmt"))
+
+        page = Site.Open("V002", "P002")
+        page.Post(page.FieldName("grdItemSelection", "btnAdd", 0) & ".x")
+        page.Post(page.FieldName("grdItem", "btnRemove", 0) & ".x")
+        Assert.Empty(page.Rows("grdItem"))
+        Assert.Contains("$('#lblProCount').text('0');", page.Html)
     End Sub
 
     <Fact>
@@ -35,6 +41,7 @@ Public Class EditRowTests
         Dim page = Site.Open("V001", "P001")
         page.Post(page.FieldName("grdItem", "btnfuturereq", 1) & ".x")
         Assert.Equal(Tomorrow, page.Value("grdItem_ctl03_txtfuturedate_1"))
+        Assert.Equal("N", page.Value("grdItem_ctl03_hdnReportType_1"))
         page.Post(page.FieldName("grdItem", "btnfuturereq", 1) & ".x")
         Assert.Equal("", page.Value("grdItem_ctl03_txtfuturedate_1"))
     End Sub
@@ -72,6 +79,18 @@ Public Class EditRowTests
         page.Post(page.FieldName("grdItem", "btnPathRequest", 2) & ".x")
         Assert.Contains(">Skin punch</textarea>", page.Html)
         Assert.Equal(Tomorrow & " 09:30 AM", page.Value("txtDatetime"))
+
+        Db.Execute("INSERT INTO PATHOLOGYREQUEST (PR_SLNO, PT_NO, VISIT_NO, DO_CODE, PD_CODE, PAC_REQUESTTYPE, PA_SPECMEN) VALUES (9, 'P001', 'V001', 'D001', 'L003', 'B', 'Stored')")
+        Try
+            page = Site.Open("V001", "P001")
+            page.Post("chkDispAll", New Dictionary(Of String, String) From {{"chkDispAll", "on"}, {"__EVENTTARGET", "chkDispAll"}})
+            page.Post(page.FieldName("grdItemSelection", "btnAdd", 1) & ".x")
+            page.Post(page.FieldName("grdItem", "btnPathRequest", 2) & ".x")
+            Assert.Contains(">Stored</textarea>", page.Html)
+            Assert.Matches("^\d\d/\d\d/\d{4} \d\d:\d\d [AP]M$", page.Value("txtDatetime"))
+        Finally
+            Db.Execute("DELETE FROM PATHOLOGYREQUEST WHERE PR_SLNO = 9")
+        End Try
     End Sub
 
     <Fact>

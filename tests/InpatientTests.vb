@@ -48,6 +48,17 @@ Public Class InpatientTests
         Dim page = Open(ipNo:="IP002")
         Assert.Contains("ShowError('Warning','Entry allowed only after patient discharge.');", page.Html)
         Assert.Contains("$('input, select,  textarea, #btnPrint, #btnSave').attr('disabled','disabled');", page.Html)
+
+        page = Open()
+        page.Post(page.FieldName("grdItemSelection", "btnAdd", 2) & ".x")
+        Db.Execute("UPDATE IPADMISSION SET DISCHARGESTATUS = '' WHERE IP_NO = 'IP001'")
+        Try
+            page.Post("target:btSave", New Dictionary(Of String, String) From {{page.FieldName("grdItem", "txtfuturedate", 0), Tomorrow}})
+            Assert.Contains("ShowError('Warning','Entry allowed only after patient discharge.');", page.Html)
+            Assert.Equal(0L, Db.Scalar("SELECT COUNT(*) FROM INVESTIGATION WHERE IP_NO = 'IP001'"))
+        Finally
+            Db.Execute("UPDATE IPADMISSION SET DISCHARGESTATUS = 'D' WHERE IP_NO = 'IP001'")
+        End Try
     End Sub
 
     <Fact>

@@ -10,6 +10,20 @@ Public Class OpenVisitTests
     End Sub
 
     <Fact>
+    Public Sub StoredRemarksAndTheLabEmailShowAsTheyWereWritten()
+        Db.Execute("UPDATE INVESTIGATION SET REMARKS = 'Hb &lt; 10' WHERE PD_CODE = 'R001' AND VISIT_NO = 'V001'")
+        Db.Execute("UPDATE EXTERNALLAB SET LBC_EMAIL = 'o''brien@cityreflab.example' WHERE LB_CODE = 'LAB1'")
+        Try
+            Dim page = Site.Open("V001", "P001")
+            Assert.Contains(">Hb &amp;lt; 10</textarea>", page.Html)
+            Assert.Contains("$('#txtLabmailID').val('o\u0027brien@cityreflab.example');", page.Html)
+        Finally
+            Db.Execute("UPDATE INVESTIGATION SET REMARKS = 'Fever for 3 days' WHERE PD_CODE = 'R001' AND VISIT_NO = 'V001'")
+            Db.Execute("UPDATE EXTERNALLAB SET LBC_EMAIL = 'orders@cityreflab.example' WHERE LB_CODE = 'LAB1'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ABilledRowIsLockedAndAnUnbilledOneIsNot()
         Dim page = Site.Open("V001", "P001")
         Assert.Matches("id=""grdItem_ctl02_txtQty_0""[^>]*disabled=""disabled""", page.Html)

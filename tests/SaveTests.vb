@@ -14,6 +14,7 @@ Public Class SaveTests
         Db.Execute("DELETE FROM INVESTIGATION WHERE VISIT_NO = 'V003'")
         Db.Execute("DELETE FROM OPCONSULT WHERE VISIT_NO = 'V003'")
         Db.Execute("DELETE FROM VISIT WHERE VISIT_NO = 'V003'")
+        Db.Execute("DELETE FROM INSUREDORDER WHERE VISIT_NO = 'V003'")
         Db.Execute("DELETE FROM TEMPLATEITEM WHERE TM_CODE IN (SELECT TM_CODE FROM TEMPLATE WHERE TMC_DESC LIKE 'Test %')")
         Db.Execute("DELETE FROM TEMPLATE WHERE TMC_DESC LIKE 'Test %'")
     End Sub
@@ -115,6 +116,13 @@ Public Class SaveTests
         Add(page, "Complete Blood Count")
         page.Post(page.FieldName("grdItem", "btnhidQtyChange", 0), New Dictionary(Of String, String) From {{page.FieldName("grdItem", "txtQty", 0), "30"}})
         Assert.Equal("1,350.00", page.Value("txtTotalSchemeAmount"))
+        page.Post("target:btSave")
+        Assert.Equal("Y", Db.Scalar("SELECT APPROVALREQUIRED FROM INVESTIGATION WHERE VISIT_NO = 'V003' AND PD_CODE = 'L001'"))
+
+        Db.Execute("DELETE FROM INVESTIGATION WHERE VISIT_NO = 'V003'")
+        Db.Execute("INSERT INTO INSUREDORDER VALUES ('V003', 'P002', 'D001', 'PHARMACY', 600)")
+        page = Site.Open("V003", "P002", type:=0)
+        Add(page, "Complete Blood Count")
         page.Post("target:btSave")
         Assert.Equal("Y", Db.Scalar("SELECT APPROVALREQUIRED FROM INVESTIGATION WHERE VISIT_NO = 'V003' AND PD_CODE = 'L001'"))
     End Sub

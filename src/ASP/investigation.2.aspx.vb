@@ -190,9 +190,9 @@ Partial Public Class emr_investigation_aspx
 
         Dim Container As System.Web.UI.IDataItemContainer = CType(__ctrl.BindingContainer, System.Web.UI.IDataItemContainer)
 
-        ' Remarks become the body of the textarea, so the stored text is what appears as its
-        ' starting value.
-        __ctrl.SetDataBoundString(0, System.Convert.ToString(Container.DataItem("Remarks"), System.Globalization.CultureInfo.CurrentCulture))
+        ' Remarks become the body of the textarea, HTML-encoded, so the stored text is what
+        ' appears as its starting value.
+        __ctrl.SetDataBoundString(0, System.Web.HttpUtility.HtmlEncode(System.Convert.ToString(Container.DataItem("Remarks"), System.Globalization.CultureInfo.CurrentCulture)))
 
     End Sub
 

@@ -140,8 +140,8 @@ Namespace Cylaza.Mediware.CAS.Domain
 
         ''' <summary>The insured amount of the visit's orders in the modules other than the one named.</summary>
         Public Function GetInsuredAmount(moduleName As String, visitNo As String, ptNo As String, doCode As String) As String
-            Dim sum As Object = Db.Scalar("SELECT SUM(AMOUNT) FROM INSUREDORDER WHERE MODULE <> @p0 AND VISIT_NO = @p1 AND DO_CODE = @p3 AND (@p2 = '' OR PT_NO = @p2)",
-                                          moduleName, visitNo, If(ptNo, ""), doCode)
+            Dim sum As Object = Db.Scalar("SELECT SUM(AMOUNT) FROM INSUREDORDER WHERE MODULE <> @p0 AND VISIT_NO = @p1 AND DO_CODE = @p3 AND PT_NO = @p2",
+                                          moduleName, visitNo, ptNo, doCode)
             Return If(IsDBNull(sum), "0", CStr(sum))
         End Function
 
