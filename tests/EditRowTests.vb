@@ -54,9 +54,9 @@ Public Class EditRowTests
         Assert.True(shown.Success, "No script shows the row's checklist")
         Assert.Contains("id=""" & shown.Groups(1).Value & """", page.Html)
         page.Post(page.FieldName("grdItem", "btnhidQtyChange", 1), New Dictionary(Of String, String) From {
-            {page.FieldName("grdItem", "hdnIVContrast", 1), "Y"}, {page.FieldName("grdItem", "txtMannitol", 1), "100 ml"}})
+            {page.FieldName("grdItem", "hdnIVContrast", 1), "Y"}, {page.FieldName("grdItem", "txtMannitol", 1), "100 ml &lt;1 h"}})
         Assert.Equal("Y", page.Value("grdItem_ctl03_hdnIVContrast_1"))
-        Assert.Contains(">100 ml</textarea>", page.Html)
+        Assert.Contains(">100 ml &amp;lt;1 h</textarea>", page.Html)
     End Sub
 
     <Fact>

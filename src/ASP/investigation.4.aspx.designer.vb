@@ -136,7 +136,7 @@ Partial Public Class emr_investigation_aspx
         Dim container As IDataItemContainer
         Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
         container = CType(target.BindingContainer, IDataItemContainer)
-        target.SetDataBoundString(0, Convert.ToString(container.DataItem("Mannitol"), CultureInfo.CurrentCulture))
+        target.SetDataBoundString(0, System.Web.HttpUtility.HtmlEncode(Convert.ToString(container.DataItem("Mannitol"), CultureInfo.CurrentCulture)))
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>
