@@ -574,7 +574,7 @@ Partial Class EMR_Investigation
                 If Res_Status = "0" Then
                     If EnableCeed = "Y" Or EnableWinsoft = "Y" Then
                         If CEED_status = 0 And vresid = "" Then
-                            RunScript("ShowError('Error','" & sxml & "');", False)
+                            RunScript("ShowError('Error','" & HttpUtility.JavaScriptStringEncode(sxml) & "');", False)
                             _CEEDBLL.SaveCEEDLog(objComment, sxml)
                             Return False
                         End If
@@ -597,7 +597,7 @@ Partial Class EMR_Investigation
                             End If
                             xmlDoc.LoadXml(vssxmlline)
                         ElseIf CEED_status = -1 And vresid <> "" And EnableWinsoft = "Y" Then
-                            RunScript("ShowError('Error','" & vresid & " " & sxml & "');", False)
+                            RunScript("ShowError('Error','" & HttpUtility.JavaScriptStringEncode(vresid & " " & sxml) & "');", False)
                             _CEEDBLL.SaveCEEDLog(objComment, vresid & " " & sxml)
                             Return False
                         End If
@@ -743,7 +743,7 @@ Partial Class EMR_Investigation
                                 _CEEDBLL.SaveCEEDLog(objComment, stremc)
                             End If
                         Else
-                            RunScript("ShowError('Error','" & sxml & "');", False)
+                            RunScript("ShowError('Error','" & HttpUtility.JavaScriptStringEncode(sxml) & "');", False)
                             _CEEDBLL.SaveCEEDLog(objComment, sxml)
                         End If
                     End If
