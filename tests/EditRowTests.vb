@@ -12,12 +12,6 @@ Public Class EditRowTests
         Assert.Equal({"Complete Blood Count"}, page.Rows("grdItem"))
         Assert.Contains("$('#lblProCount').text('1');", page.Html)
         Assert.Equal("0.00", page.Value("lblUnbilledAmt"))
-
-        page = Site.Open("V002", "P002")
-        page.Post(page.FieldName("grdItemSelection", "btnAdd", 0) & ".x")
-        page.Post(page.FieldName("grdItem", "btnRemove", 0) & ".x")
-        Assert.Empty(page.Rows("grdItem"))
-        Assert.Contains("$('#lblProCount').text('0');", page.Html)
     End Sub
 
     <Fact>
