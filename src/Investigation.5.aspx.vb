@@ -159,7 +159,8 @@ Partial Class EMR_Investigation
 
                                 ' The email is written to both the value and data-email, so the
                                 ' client can tell an edited address from the stored one.
-                                RunScript("$('#txtLabmailID').val('" & HttpUtility.JavaScriptStringEncode(dtexLbl.Rows(0)("LBC_EMAIL").ToString) & "');$('#txtLabmailID').attr('data-email','" & HttpUtility.JavaScriptStringEncode(dtexLbl.Rows(0)("LBC_EMAIL").ToString) & "');", True)
+                                Dim labEmail As String = HttpUtility.JavaScriptStringEncode(dtexLbl.Rows(0)("LBC_EMAIL").ToString)
+                                RunScript("$('#txtLabmailID').val('" & labEmail & "');$('#txtLabmailID').attr('data-email','" & labEmail & "');", True)
 
                             Else
                                 ' With no external lab record, both are cleared so an address from
