@@ -6,10 +6,13 @@ Imports System.Data.SqlClient
 Imports System.Web.UI.HtmlControls
 Imports System.Net.Sockets
 Imports System.Web.Services.Protocols
+Imports System.Web
+Imports System.Web.HttpContext
 
 Partial Public Class EMR_Investigation
     Inherits System.Web.UI.Page
 
+#Region "ControlDeclaration"
     ''' <summary>
     ''' ASP.NET AJAX allows exactly one ScriptManager per page, and the UpdatePanels and
     ''' UpdateProgress declared here need it to do partial postbacks.
@@ -139,6 +142,7 @@ Partial Public Class EMR_Investigation
     ''' inside this form in the markup.
     ''' </summary>
     Protected WithEvents Laboratory As Global.System.Web.UI.HtmlControls.HtmlForm
+#End Region
 
     ''' <summary>
     ''' Class-level Dim fields are Private, and a new page instance is created for each request.
