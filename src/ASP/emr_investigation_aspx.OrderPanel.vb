@@ -15,10 +15,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''lblBilledAmt control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblTotalBilledAmt() As Global.System.Web.UI.WebControls.Label
         Dim ctrl As Global.System.Web.UI.WebControls.Label
@@ -33,10 +29,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''lblTotalBilledAmt control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtUnbAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -48,10 +40,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.Value = "0.00"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''txtUnbAmtOther control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtBilledAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -65,10 +53,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''txtBilledAmtOther control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSchemeAmtOther() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -80,10 +64,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.Value = "0.00"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''txtSchemeAmtOther control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSchemeAmount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -97,10 +77,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''txtSchemeAmount control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtTotalSchemeAmount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -113,10 +89,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''txtTotalSchemeAmount control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdntimeperiod() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -127,10 +99,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "hdntimeperiod"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''hdntimeperiod control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Sub __BuildControl__control63(ByVal __ctrl As Global.System.Web.UI.Control)
@@ -394,10 +362,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''UpdatePanel2 control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlcapMaxcreditLimit() As Global.System.Web.UI.HtmlControls.HtmlGenericControl
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlGenericControl
@@ -408,10 +372,6 @@ Partial Public Class emr_investigation_aspx
         parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl("" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "                    Maximum Credit Limit :"))
         Return ctrl
     End Function
-
-    '''<summary>
-    '''capMaxcreditLimit control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblMaxCreditLimit() As Global.System.Web.UI.WebControls.Label
@@ -426,10 +386,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''lblMaxCreditLimit control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControllblProCount() As Global.System.Web.UI.WebControls.Label
         Dim ctrl As Global.System.Web.UI.WebControls.Label
@@ -443,10 +399,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''lblProCount control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnProCount() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -456,10 +408,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "hdnProCount"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''hdnProCount control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnCeed() As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -473,10 +421,6 @@ Partial Public Class emr_investigation_aspx
         parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl("" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "                CEED Response"))
         Return ctrl
     End Function
-
-    '''<summary>
-    '''btnCeed control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnEmailReq() As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -496,10 +440,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''btnEmailReq control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtnShowPrint() As Global.System.Web.UI.HtmlControls.HtmlButton
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlButton
@@ -514,10 +454,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''btnShowPrint control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtSave() As Global.System.Web.UI.WebControls.Button
         Dim ctrl As Global.System.Web.UI.WebControls.Button
@@ -530,10 +466,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.UseSubmitBehavior = False
         Return ctrl
     End Function
-
-    '''<summary>
-    '''btSave control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlbtCanceleAuth() As Global.System.Web.UI.WebControls.Button
@@ -549,10 +481,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''btCanceleAuth control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlconfirm_value() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -562,10 +490,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "confirm_value"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''confirm_value control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnprocdate() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -577,10 +501,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''hdnprocdate control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControlhdnToothNoEntry() As Global.System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlInputHidden
@@ -590,10 +510,6 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "hdnToothNoEntry"
         Return ctrl
     End Function
-
-    '''<summary>
-    '''hdnToothNoEntry control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControldivconfirmInsFile() As Global.System.Web.UI.HtmlControls.HtmlGenericControl
@@ -608,10 +524,6 @@ Partial Public Class emr_investigation_aspx
         parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl("" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "            "))
         Return ctrl
     End Function
-
-    '''<summary>
-    '''divconfirmInsFile control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control199() As Global.System.Web.UI.WebControls.ListItem
@@ -671,10 +583,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''rbtnlrequesttype control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtSpecimen() As Global.System.Web.UI.HtmlControls.HtmlTextArea
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -686,10 +594,6 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("maxlength", "1000")
         Return ctrl
     End Function
-
-    '''<summary>
-    '''txtSpecimen control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtDiagnosis() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -704,10 +608,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''txtDiagnosis control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtClinicaldetail() As Global.System.Web.UI.HtmlControls.HtmlTextArea
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -719,10 +619,6 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("maxlength", "4000")
         Return ctrl
     End Function
-
-    '''<summary>
-    '''txtClinicaldetail control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtRadioFindings() As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -736,10 +632,6 @@ Partial Public Class emr_investigation_aspx
         Return ctrl
     End Function
 
-    '''<summary>
-    '''txtRadioFindings control.
-    '''</summary>
-
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControltxtPreoperative() As Global.System.Web.UI.HtmlControls.HtmlTextArea
         Dim ctrl As Global.System.Web.UI.HtmlControls.HtmlTextArea
@@ -751,10 +643,6 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("maxlength", "4000")
         Return ctrl
     End Function
-
-    '''<summary>
-    '''txtPreoperative control.
-    '''</summary>
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control203() As Global.System.Web.UI.WebControls.ListItem
@@ -800,10 +688,6 @@ Partial Public Class emr_investigation_aspx
         Me.__BuildControl__control202(ctrl.Items)
         Return ctrl
     End Function
-
-    '''<summary>
-    '''rbtnlPrevBiopsy control.
-    '''</summary>
 
 End Class
 End Namespace
