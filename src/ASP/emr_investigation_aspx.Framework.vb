@@ -43,8 +43,7 @@ Namespace __ASP
         End Sub
         
         Public Shared Function Create_ASP_emr_investigation_aspx() As Object
-            Dim o As Object = New ASP.emr_investigation_aspx()
-            Return o
+            Return New ASP.emr_investigation_aspx()
         End Function
         
     End Class

@@ -11,33 +11,27 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control176() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkIVContrastYes"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control177() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkIVContrastNo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control178() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnIVContrast"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control178
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control178(ByVal sender As Object, ByVal e As EventArgs)
@@ -49,33 +43,27 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control179() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkRectalContrastYes"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control180() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkRectalContrastNo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control181() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnRectalContrast"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control181
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control181(ByVal sender As Object, ByVal e As EventArgs)
@@ -87,33 +75,27 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control182() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkOralContrastYes"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control183() As HtmlInputCheckBox
-        Dim result As HtmlInputCheckBox
         Dim ctrl As New HtmlInputCheckBox()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "checkbox")
         ctrl.ID = "chkOralContrastNo"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control184() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnOralContrast"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control184
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control184(ByVal sender As Object, ByVal e As EventArgs)
@@ -125,11 +107,9 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control186() As DataBoundLiteralControl
-        Dim result As DataBoundLiteralControl
         Dim ctrl As New DataBoundLiteralControl(1, 1)
         AddHandler ctrl.DataBinding, AddressOf __DataBind__control186
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBind__control186(ByVal sender As Object, ByVal e As EventArgs)
@@ -141,7 +121,6 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control185() As HtmlTextArea
-        Dim result As HtmlTextArea
         Dim ctrl As New HtmlTextArea()
         ctrl.ID = "txtMannitol"
         CType(ctrl, IAttributeAccessor).SetAttribute("maxlength", "2000")
@@ -150,13 +129,11 @@ Partial Public Class emr_investigation_aspx
         Dim literal As DataBoundLiteralControl = __BuildControl__control186()
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(literal)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control172() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("div")
         ctrl.ID = "divraddetails"
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "padding: 8px; border: 1px solid #d2cbcb;box-sizing: border-box;")
@@ -210,37 +187,31 @@ Partial Public Class emr_investigation_aspx
         mannitolText = __BuildControl__control185()
         parser.AddParsedSubObject(mannitolText)
         parser.AddParsedSubObject(New LiteralControl("</td>" & vbCrLf & "                                                                </tr>" & vbCrLf & "                " & vbCrLf & "                                                                </table>" & vbCrLf & "                                                            "))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control187() As HtmlInputButton
-        Dim result As HtmlInputButton
         Dim ctrl As New HtmlInputButton()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
         ctrl.Value = "Clear"
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "NewButton btnCheckListClear")
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 80px;display:none;")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control188() As HtmlInputButton
-        Dim result As HtmlInputButton
         Dim ctrl As New HtmlInputButton()
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
         ctrl.Value = "OK"
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "NewButton btnCheckListOK")
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 80px;")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control170() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("div")
         ctrl.TemplateControl = Me
         ctrl.ID = "divRadChecklist"
@@ -262,8 +233,7 @@ Partial Public Class emr_investigation_aspx
         okButton = __BuildControl__control188()
         parser.AddParsedSubObject(okButton)
         parser.AddParsedSubObject(New LiteralControl("                        " & vbCrLf & "                                                                " & vbCrLf & "                                                            </div>" & vbCrLf & "                                                        "))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -285,11 +255,9 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control166() As TemplateField
-        Dim result As TemplateField
         Dim field As New TemplateField()
         field.ItemTemplate = New CompiledBindableTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control167), Nothing)
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -331,7 +299,6 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlgrdItem() As GridView
-        Dim result As GridView
         Dim ctrl As New GridView()
         grdItem = ctrl
         ctrl.TemplateControl = Me
@@ -348,8 +315,7 @@ Partial Public Class emr_investigation_aspx
         __BuildControl__control65(ctrl.HeaderStyle)
         __BuildControl__control66(ctrl.RowStyle)
         __BuildControl__control67(ctrl.Columns)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -364,51 +330,42 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlupditem() As UpdatePanel
-        Dim result As UpdatePanel
         Dim ctrl As New UpdatePanel()
         upditem = ctrl
         ctrl.TemplateControl = Me
         ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control64))
         ctrl.ID = "upditem"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidProStatus() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hidProStatus = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hidProStatus"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control189() As ListItem
-        Dim result As ListItem
         Dim item As New ListItem()
         item.Value = "L"
         item.Text = "Low"
-        result = item
-        Return result
+        Return item
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control190() As ListItem
-        Dim result As ListItem
         Dim item As New ListItem()
         item.Value = "H"
         item.Text = "High"
-        result = item
-        Return result
+        Return item
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControldpSelect() As HtmlSelect
-        Dim result As HtmlSelect
         Dim ctrl As New HtmlSelect()
         dpSelect = ctrl
         ctrl.TemplateControl = Me
@@ -420,13 +377,11 @@ Partial Public Class emr_investigation_aspx
         parser.AddParsedSubObject(lowItem)
         highItem = __BuildControl__control190()
         parser.AddParsedSubObject(highItem)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlDivTemp() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("div")
         DivTemp = ctrl
         ctrl.TemplateControl = Me
@@ -435,13 +390,11 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "position: absolute;" & vbCrLf & "                                        bottom: 175px; left: 50%; max-height: 250px; height: auto; width: 60%; display: none;z-index:10px;")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        <h4 style='margin-top: 8px;'>" & vbCrLf & "                                            Template Selection</h4>" & vbCrLf & "                                    "))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControltxtOtherInvgst() As HtmlTextArea
-        Dim result As HtmlTextArea
         Dim ctrl As New HtmlTextArea()
         txtOtherInvgst = ctrl
         ctrl.TemplateControl = Me
@@ -449,13 +402,11 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "txtOtherInvgst"
         CType(ctrl, IAttributeAccessor).SetAttribute("maxlength", "1950")
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 99%; margin-top: 0px; max-height: 43px; max-width: 99%;height: 34px; resize: none;")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControltxtComment() As HtmlTextArea
-        Dim result As HtmlTextArea
         Dim ctrl As New HtmlTextArea()
         txtComment = ctrl
         ctrl.TemplateControl = Me
@@ -463,25 +414,21 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "txtComment"
         CType(ctrl, IAttributeAccessor).SetAttribute("maxlength", "500")
         CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 99%; margin-top: 0px; max-height: 43px; max-width: 99%;height: 34px; resize: none;")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnOpnKey() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hdnOpnKey = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnOpnKey"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlcmbLab() As DropDownList
-        Dim result As DropDownList
         Dim ctrl As New DropDownList()
         cmbLab = ctrl
         ctrl.TemplateControl = Me
@@ -492,13 +439,11 @@ Partial Public Class emr_investigation_aspx
         ctrl.AutoPostBack = True
         CType(ctrl, IAttributeAccessor).SetAttribute("Style", "margin-left: 5px; width: 98%;display:none;")
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "Mandatory")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblUnbilledAmt() As Label
-        Dim result As Label
         Dim ctrl As New Label()
         lblUnbilledAmt = ctrl
         ctrl.TemplateControl = Me
@@ -506,13 +451,11 @@ Partial Public Class emr_investigation_aspx
         ctrl.ID = "lblUnbilledAmt"
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl("0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblTotalUnbilledAmt() As Label
-        Dim result As Label
         Dim ctrl As New Label()
         lblTotalUnbilledAmt = ctrl
         ctrl.TemplateControl = Me
@@ -521,8 +464,7 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("Style", "display: none;")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl("0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 End Class
 End Namespace

@@ -7,41 +7,35 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidIndex() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hidIndex = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hidIndex"
         ctrl.Value = "0"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidInserttemplate() As System.Web.UI.WebControls.Button
-        Dim result As System.Web.UI.WebControls.Button
         Dim ctrl As System.Web.UI.WebControls.Button = New System.Web.UI.WebControls.Button()
         hidInserttemplate = ctrl
         ctrl.TemplateControl = Me
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "hidInserttemplate"
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("Style", "display: none;")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidPdCode() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hidPdCode = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.Value = ""
         ctrl.ID = "hidPdCode"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -181,62 +175,50 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control57() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "btnSearch"
         trigger.EventName = "ServerClick"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control58() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "chkDispAll"
         trigger.EventName = "CheckedChanged"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control59() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "btSave"
         trigger.EventName = "Click"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control60() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "btCanceleAuth"
         trigger.EventName = "Click"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control61() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "rbtnlType"
         trigger.EventName = "SelectedIndexChanged"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control62() As System.Web.UI.AsyncPostBackTrigger
-        Dim result As System.Web.UI.AsyncPostBackTrigger
         Dim trigger As System.Web.UI.AsyncPostBackTrigger = New System.Web.UI.AsyncPostBackTrigger()
         trigger.ControlID = "btnAddTempMappedIcdPro"
         trigger.EventName = "ServerClick"
-        result = trigger
-        Return result
+        Return trigger
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -257,111 +239,92 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlUpdatePanel1() As System.Web.UI.UpdatePanel
-        Dim result As System.Web.UI.UpdatePanel
         Dim ctrl As System.Web.UI.UpdatePanel = New System.Web.UI.UpdatePanel()
         UpdatePanel1 = ctrl
         ctrl.ContentTemplate = New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf __BuildControl__control3))
         ctrl.ID = "UpdatePanel1"
         ctrl.UpdateMode = System.Web.UI.UpdatePanelUpdateMode.Conditional
         __BuildControl__control56(ctrl.Triggers)
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidProdesc() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hidProdesc = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.Value = ""
         ctrl.ID = "hidProdesc"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidValidationMessage() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hidValidationMessage = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.Value = ""
         ctrl.ID = "hidValidationMessage"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhidSlno() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hidSlno = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.Value = ""
         ctrl.ID = "hidSlno"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnDecimalVal() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnDecimalVal = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnDecimalVal"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnExtLabRequest() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnExtLabRequest = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnExtLabRequest"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnDigitalPrint() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnDigitalPrint = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnDigitalPrint"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnDraft() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnDraft = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnDraft"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnPrevDraft() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnPrevDraft = ctrl
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnPrevDraft"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControldivLegendICDMap() As System.Web.UI.HtmlControls.HtmlGenericControl
-        Dim result As System.Web.UI.HtmlControls.HtmlGenericControl
         Dim ctrl As System.Web.UI.HtmlControls.HtmlGenericControl = New System.Web.UI.HtmlControls.HtmlGenericControl("div")
         divLegendICDMap = ctrl
         ctrl.TemplateControl = Me
@@ -370,32 +333,27 @@ Partial Public Class emr_investigation_aspx
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("title", "ICD Mapped Investigations")
         Dim parser As System.Web.UI.IParserAccessor = ctrl
         parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & "                                                <img src=""../img/Suggestion_Bulb.png"" style=""width: 16px; height: 16px;"" />ICD Mapped Investigations" & vbCrLf & "                                            "))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnShowHideRateField() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnShowHideRateField = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnShowHideRateField"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhdnApplyAll() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         hdnApplyAll = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnApplyAll"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -410,25 +368,21 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control70() As System.Web.UI.HtmlControls.HtmlImage
-        Dim result As System.Web.UI.HtmlControls.HtmlImage
         Dim ctrl As System.Web.UI.HtmlControls.HtmlImage = New System.Web.UI.HtmlControls.HtmlImage()
         ctrl.TemplateControl = Me
         ctrl.ID = "imgInsurance"
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("style", "float: left")
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control71() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "txtScheme"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control71
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control71(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -440,14 +394,12 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control72() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "txtApprovalRequired"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control72
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control72(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -459,14 +411,12 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control73() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "txtOutletCode"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control73
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control73(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -478,14 +428,12 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control74() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "txtApprovalStatus"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control74
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control74(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -497,14 +445,12 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control75() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "txtBilledStatus"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control75
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control75(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -516,14 +462,12 @@ Partial Public Class emr_investigation_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control76() As System.Web.UI.HtmlControls.HtmlInputHidden
-        Dim result As System.Web.UI.HtmlControls.HtmlInputHidden
         Dim ctrl As System.Web.UI.HtmlControls.HtmlInputHidden = New System.Web.UI.HtmlControls.HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, System.Web.UI.IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnStatus"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control76
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 End Class
 End Namespace
