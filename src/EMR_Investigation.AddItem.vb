@@ -43,7 +43,6 @@ Partial Class EMR_Investigation
                     Dim blnShowProcViaICD As Boolean = False
                     Dim ObjSettingsBLL As New SettingsBLL()
                     Dim ObjInvsBll As New InvestigationBLL
-                    Dim ObjOppBll As New OpConsultBLL()
                     Dim ObjDocSet As New DoctorSettingsDto()
                     ' Settings are read for the doctor code held in session, while the order
                     ' lookups below use the DoCode request value.

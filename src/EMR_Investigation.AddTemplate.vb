@@ -25,17 +25,8 @@ Partial Class EMR_Investigation
             Dim dr As DataRow
             Dim invType As InvestigationDto.InvestigationType
             Dim intSetId As Integer = 0
-            Dim ipDl As New IPConsultBLL
-            Dim Ins As New InsuranceBLL
-            Dim insDto As New InsuranceDto
             Dim schcode As String = ""
-            Dim strqty As String = ""
-            Dim stroverallTax As String = ""
-            Dim dtFac As New DataTable
-            Dim fac As String = ""
             Dim haveIns As Boolean = False
-            Dim _IpDl As New IPInvestigationBLL
-            Dim _Dto As New IPConsultDto
             Dim _sp As New GenFunction
             Dim _Invdl As New InvestigationBLL
             Dim visit As New VisitDto
@@ -358,7 +349,6 @@ Partial Class EMR_Investigation
                 End If
             End If
 
-            Dim strprevamt As String = lblUnbilledAmt.Text
             hidResultEntry.Value = 0
             hidIndex.Value = 0
 

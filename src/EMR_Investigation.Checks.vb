@@ -49,18 +49,12 @@ Partial Class EMR_Investigation
     Private Sub CheckCreditLimit()
         Dim objInvestigationBLL As InvestigationBLL
         Dim objGenFunction As GenFunction = New GenFunction()
-        Dim labBll As OpConsultBLL = New OpConsultBLL
         objInvestigationBLL = New InvestigationBLL
         Dim strCreditLimit As String
         Dim strCustomer As String
         Dim visitDate As Date = New Date()
-        Dim appSlipDataTable As DataTable = New DataTable()
-        Dim grad As GraphicalRadiologyBLL = New GraphicalRadiologyBLL()
         Dim InsuredAmount As String = ""
 
-        Dim dentAmount As String
-        Dim dentBll As DentalOrderingBLL = New DentalOrderingBLL()
-        Dim aDataTable As DataTable = New DataTable()
         Dim aMatrix As String = ""
 
         Dim IsInsuredPatient As Boolean

@@ -29,8 +29,6 @@ Partial Class EMR_Investigation
             Dim dischargeinvdto As New DischargeInvestigationDTO
             Dim dtReviewinvestigation As DataTable
             Dim _GenFun As New GenFunction
-            Dim OpConsBll As New OpConsultBLL
-            Dim messageText As String = ""
             Dim obj As New DoctorSettingsDto
             Dim objhoms As New SettingsBLL
             Dim SettObj As New HospitalSettingsDto
@@ -46,7 +44,6 @@ Partial Class EMR_Investigation
             For i As Integer = 0 To grdItem.Rows.Count - 1
 #Region "Test"
                 Dim objItemReviewDto As New InvestigationDto
-                Dim obj1 As New CeedDto
                 Dim status As String = "N"
                 Dim ApprovalStatus As String = "NotApproved"
                 If dtReviewinvestigation.Select("PdCode='" & CType(grdItem.Rows(i).FindControl("txtPdCode"), HtmlControls.HtmlInputHidden).Value & "' and FutureDate= '" & CType(grdItem.Rows(i).FindControl("txtfuturedate"), HtmlControls.HtmlInputText).Value & "'").Length > 0 Then
@@ -251,7 +248,6 @@ Partial Class EMR_Investigation
             objPathdata.haematologyDetail = txtHaematology.Value.Replace("'", "")
             objPathdata.Comments = txtothers.Value.Replace("'", "")
             Dim PathReqdate = CType(txtDatetime.Value, String)
-            Dim dtPathReqDate As Date
             genfun.ConvertToDate(PathReqdate, objPathdata.Pathdate, "dd/MM/yyyy hh:mm tt")
             If rbtnlrequesttype.SelectedValue = "" Then
                 RunScript("ShowError('Warning','Select pathology examination type.');", False)

@@ -146,25 +146,19 @@ Partial Class EMR_Investigation
             Dim ClaimDetails As New List(Of CeedDto)
             Dim oGenfun As New GenFunction
             Dim OpConsultBll As New OpConsultBLL
-            Dim Claim As String = ""
             Dim HoDetail As New HospitalDto
             Dim eAuthXMLGenerated As String = ""
             Dim eAuthGeneratedID As String = ""
             Dim CEEDBLL As New CeedBLL
-            Dim CEEDLog As String
             Dim SettingsBLL As New SettingsBLL
             Dim EClaimSettings As New DataTable
-            Dim ErrorLocation As String = ""
 
             Dim Dispositionflag As String = ""
             Dim eAuthXMlFile As String = ""
 
 
-            Dim ProcedureCount As Integer = 0
 
 
-            Dim SoftwareProviderCredential As String = ""
-            Dim InsuranceProviderCredential As String = ""
             Dim DhaLink As String = ""
             Dim DhaLoginName As String = ""
             Dim DhaLoginPassword As String = ""
@@ -204,7 +198,6 @@ Partial Class EMR_Investigation
             eAuthXMLGenerated = "eAuthReq_" & Format(Now, "dd-MM-yyyy HH-mm-ss") & ".xml"
             eAuthXMlFile = eAuthXMLGenerated
             eAuthXMLToCancel.eAuthFileName = eAuthXMLGenerated
-            Dim dtEauthID As Date
 
 
             eAuthXMLCanceled = OpConsultBll.GetOpConsultation(Request("VisitNo"), Request("pt_no"), Request("DoCode"), "N")

@@ -36,7 +36,6 @@ Partial Class EMR_Investigation
         Dim objgen = New GenFunction
         Dim dt As New DataTable
         Dim dtDiag As New DataTable
-        Dim objSettingsBLL As New SettingsBLL
         Try
             ' Inpatient and discharge orders are only editable once CheckDischarge returns a
             ' non-empty status. An empty result locks the page and stops the load.

@@ -31,8 +31,6 @@ Partial Public Class EMR_Investigation
             Dim loadDiagnosis As Boolean = False
 
             Dim dtDiagnosis As New DataTable
-            Dim dtMappedDiagnosis As New DataTable
-            Dim strICDList As String = ""
             Dim lstICD As List(Of String)
 
             Dim LoadDeptWisePrcdAndMedc As Boolean = False
@@ -48,10 +46,6 @@ Partial Public Class EMR_Investigation
             ' Both IP and DS take the inpatient path. It applies no scheme, insurance or diagnosis
             ' filters, hides the credit limit and passes "I".
             If Request.Item("OPIP") = "IP" Or Request.Item("OPIP") = "DS" Then
-                Dim IPConsultBll As New IPConsultBLL
-                Dim dtScheme As New DataTable
-                Dim itemBllIP As New IPInvestigationBLL()
-                Dim ipConDto As New IPConsultDto
 
                 lblMaxCreditLimit.Visible = False
                 capMaxcreditLimit.Visible = False

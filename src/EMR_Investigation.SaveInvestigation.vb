@@ -33,10 +33,8 @@ Partial Class EMR_Investigation
             Dim Res_Status As String = "0"
             Dim strFilename As String = ""
             Dim hospitaldto As New HospitalDto
-            Dim ihospitaldto As Cylaza.Mediware.CAS.Domain.HospitalBLL = New Cylaza.Mediware.CAS.Domain.HospitalBLL
             Dim InsuredCl12Ser As String = ""
             Dim hdnsubErrorDesc As String = ""
-            Dim InsuredMSHS4Ser As String = ""
             Dim _CEEDBLL As New Cylaza.Mediware.CAS.Domain.CeedBLL
             Dim xmlCEED As String = ""
             Dim strdirectory As String = ""
@@ -55,12 +53,7 @@ Partial Class EMR_Investigation
             Dim _SettingsBLL As New Cylaza.Mediware.CAS.Domain.SettingsBLL
             Dim dsSetting As New DataTable
             Dim claimResponse As Boolean = False
-            Dim dtResponse As New DataTable
-            Dim _GraphicalRadiologyBLL As New GraphicalRadiologyBLL
             Dim InsuredAmount As String = ""
-            Dim _DentalOrderingBLL As New DentalOrderingBLL
-            Dim dtDentalTrmt As New DataTable
-            Dim strStatus As String = ""
             Dim objVisit As New VisitDto
             Dim _VisitBLL As New VisitBLL
             Dim ValidationStatus As Integer = 0
@@ -416,7 +409,6 @@ Partial Class EMR_Investigation
                     End If
 
                     If CType(grdItem.Rows(iIndex).FindControl("hdnPlain"), HtmlInputHidden).Value.Trim <> "" Or CType(grdItem.Rows(iIndex).FindControl("hdnIVContrast"), HtmlInputHidden).Value.Trim <> "" Or CType(grdItem.Rows(iIndex).FindControl("hdnRectalContrast"), HtmlInputHidden).Value.Trim <> "" Or CType(grdItem.Rows(iIndex).FindControl("hdnOralContrast"), HtmlInputHidden).Value.Trim <> "" Or CType(grdItem.Rows(iIndex).FindControl("txtMannitol"), HtmlTextArea).Value.Trim <> "" Then
-                        Dim lstRadChecklist As New List(Of RadChecklist)
                         Dim radcheck As New RadChecklist
                         radcheck.Plain = CType(grdItem.Rows(iIndex).FindControl("hdnPlain"), HtmlInputHidden).Value
                         radcheck.IVContrast = CType(grdItem.Rows(iIndex).FindControl("hdnIVContrast"), HtmlInputHidden).Value

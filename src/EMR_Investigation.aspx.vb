@@ -200,7 +200,6 @@ Partial Class EMR_Investigation
         Dim objCeed As New Cylaza.Mediware.CAS.Domain.CeedBLL
         Dim RespDt As New DataTable
         Dim _genFun As New GenFunction
-        Dim objSeting As New Cylaza.Mediware.CAS.Core.HospitalSettingsDto
         Dim Response, header, visitNo, ptno, doCode As String
         Dim Sl As Integer
         Try

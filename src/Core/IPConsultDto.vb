@@ -1,4 +1,0 @@
-Namespace Cylaza.Mediware.CAS.Core
-    Public Class IPConsultDto
-    End Class
-End Namespace

@@ -1,4 +1,0 @@
-Namespace Cylaza.Mediware.CAS.Domain
-    Public Class IPConsultBLL
-    End Class
-End Namespace
