@@ -32,11 +32,11 @@ Partial Class EMR_Investigation
                 Case "AddItem"
                     ' The button sits in a cell whose parent is the row, so two Parent steps reach
                     ' the GridViewRow. Wrapping the button in another container breaks this cast.
-                    Dim gtrSelRow As GridViewRow = CType(CType(e.CommandSource, Control).Parent.Parent, GridViewRow)
+                    Dim grdSelectRow As GridViewRow = CType(CType(e.CommandSource, Control).Parent.Parent, GridViewRow)
                     ' Template items are handed to hidInserttemplate_Click with hidPdCode set
                     ' first. Nothing else in this handler runs for them.
-                    If CType(gtrSelRow.FindControl("hdnTemplate"), HtmlInputHidden).Value = "Y" Then
-                        hidPdCode.Value = CType(gtrSelRow.FindControl("hdnPdCode"), HtmlInputHidden).Value
+                    If CType(grdSelectRow.FindControl("hdnTemplate"), HtmlInputHidden).Value = "Y" Then
+                        hidPdCode.Value = CType(grdSelectRow.FindControl("hdnPdCode"), HtmlInputHidden).Value
                         hidInserttemplate_Click(sender, e)
                         Exit Sub
                     End If
@@ -95,8 +95,6 @@ Partial Class EMR_Investigation
                     ' Reset so the next item is checked against ICD mappings again.
                     hdnICDProMapBool.Value = False
 
-
-                    Dim grdSelectRow As GridViewRow = CType(CType(e.CommandSource, Control).Parent.Parent, GridViewRow)
 
                     ' Every column the grdItem template binds must be added here and filled for
                     ' both the copied rows and the new row. Future is the only typed column
@@ -577,8 +575,7 @@ Partial Class EMR_Investigation
     ''' text from the database cannot add markup to the dialogs.
     ''' </summary>
     Private Shared Function HtmlText(ByVal value As Object) As String
-        Dim text As String = "" & value
-        Return HttpUtility.HtmlEncode(text)
+        Return HttpUtility.HtmlEncode("" & value)
     End Function
 
 End Class

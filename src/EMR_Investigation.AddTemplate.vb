@@ -164,7 +164,6 @@ Partial Class EMR_Investigation
                 haveIns = False
             End If
 
-            invType = New InvestigationDto.InvestigationType
             If rbtnlType.SelectedValue = 0 Then
                 invType = InvestigationDto.InvestigationType.Pathology
             ElseIf rbtnlType.SelectedValue = 1 Then
@@ -330,7 +329,7 @@ Partial Class EMR_Investigation
 
                     Else
                         If hidValidationMessage.Value <> "" Then
-                            hidValidationMessage.Value = hidValidationMessage.Value.ToString + " , " + dtmain.Rows(i)("DESCRIPTION").ToString
+                            hidValidationMessage.Value = hidValidationMessage.Value + " , " + dtmain.Rows(i)("DESCRIPTION").ToString
                         Else
                             hidValidationMessage.Value = dtmain.Rows(i)("DESCRIPTION").ToString
                         End If
@@ -344,7 +343,7 @@ Partial Class EMR_Investigation
                 grdItem.DataSource = dtRes
                 grdItem.DataBind()
                 If hidValidationMessage.Value <> "" Then
-                    _sp.RunScript(Me, "ShowError('Warning','" + System.Web.HttpUtility.JavaScriptStringEncode(hidValidationMessage.Value.ToString) + " already requested ');", True)
+                    _sp.RunScript(Me, "ShowError('Warning','" + System.Web.HttpUtility.JavaScriptStringEncode(hidValidationMessage.Value) + " already requested ');", True)
                     Exit Sub
                 End If
             End If

@@ -29,10 +29,8 @@ Partial Class EMR_Investigation
             Dim dischargeinvdto As New DischargeInvestigationDTO
             Dim dtReviewinvestigation As DataTable
             Dim _GenFun As New GenFunction
-            Dim obj As New DoctorSettingsDto
             Dim objhoms As New SettingsBLL
             Dim SettObj As New HospitalSettingsDto
-            obj = objhoms.GetDoctorSettings(Session("DoCode"))
             SettObj = objhoms.GetHospitalSettings()
             If grdItem.Rows.Count = 0 And txtComment.Value.Trim.Length = 0 Then
                 RunScript("ShowError('Warning','No Procedures Selected.');", False)
@@ -148,7 +146,7 @@ Partial Class EMR_Investigation
                             objItemReviewDto.FutureReqDate = futurereviewDate
                         End If
                         If CType(grdItem.Rows(i).FindControl("hdnReqestedDate"), HtmlControls.HtmlInputHidden).Value <> "" Then
-                            Dim ReqDate = CType(CType(grdItem.Rows(i).FindControl("hdnReqestedDate"), HtmlControls.HtmlInputHidden).Value, String)
+                            Dim ReqDate = CType(grdItem.Rows(i).FindControl("hdnReqestedDate"), HtmlControls.HtmlInputHidden).Value
                             Dim dtReqDate As Date
 
                             If _GenFun.ConvertToDate(ReqDate, dtReqDate, "dd/MM/yyyy hh:mm:ss tt") = False Then
@@ -178,7 +176,7 @@ Partial Class EMR_Investigation
             dischargeinvdto.PatientNo = Request("pt_no")
             If dpSelect.SelectedIndex = 0 Then
                 dischargeinvdto.Priority = "L"
-            ElseIf dpSelect.SelectedIndex = "1" Then
+            ElseIf dpSelect.SelectedIndex = 1 Then
                 dischargeinvdto.Priority = "H"
             End If
             dischargeinvdto.DoctorsComment = txtComment.Value
@@ -247,8 +245,7 @@ Partial Class EMR_Investigation
             objPathdata.futureBiopsyDetail = txtBiopsyDetails.Value.Replace("'", "")
             objPathdata.haematologyDetail = txtHaematology.Value.Replace("'", "")
             objPathdata.Comments = txtothers.Value.Replace("'", "")
-            Dim PathReqdate = CType(txtDatetime.Value, String)
-            genfun.ConvertToDate(PathReqdate, objPathdata.Pathdate, "dd/MM/yyyy hh:mm tt")
+            genfun.ConvertToDate(txtDatetime.Value, objPathdata.Pathdate, "dd/MM/yyyy hh:mm tt")
             If rbtnlrequesttype.SelectedValue = "" Then
                 RunScript("ShowError('Warning','Select pathology examination type.');", False)
                 RunScript("setDatePicker();", False)

@@ -198,8 +198,6 @@ Partial Class EMR_Investigation
 
                     End If
                     Dim dts As DataTable
-                    ' After the next line, dts is the same table object as dt, not the clone.
-                    dts = dt.Clone
                     dts = dt
 
                     ' The current type's amounts start at zero. _decimalCount gives the number of

@@ -69,7 +69,7 @@ Partial Public Class EMR_Investigation
                     insD = insBll.GetInsurancesByInsSlNo(VD.InsuranceNo)
                     ' The decimal count is the number of places shown. With _decimalCount = 2, a
                     ' limit of 1500 is shown as 1,500.00 under an en-US culture.
-                    lblMaxCreditLimit.Text = FormatNumber(CDbl(insD.MaxLimit_OP), Convert.ToInt32(_decimalCount))
+                    lblMaxCreditLimit.Text = FormatNumber(insD.MaxLimit_OP, Convert.ToInt32(_decimalCount))
                 Else
                     blnInsured = False
                     ' An uninsured visit shows zero, and the limit box is also hidden on the

@@ -23,12 +23,12 @@ Partial Class EMR_Investigation
             Dim _OpConsultBLL As New OpConsultBLL
             Dim InsClaimFormStatus As String = ""
             Dim dtDoctorSettings As New DoctorSettingsDto
-            Dim dtSettings As New Cylaza.Mediware.CAS.Domain.SettingsBLL
+            Dim _SettingsBLL As New Cylaza.Mediware.CAS.Domain.SettingsBLL
             Dim _objHospitalSetup As New HospitalSettingsDto
             Dim dtObjs As New PathologyDTO
 
-            dtDoctorSettings = dtSettings.GetDoctorSettings(Session("DoCode"))
-            _objHospitalSetup = dtSettings.GetHospitalSettings()
+            dtDoctorSettings = _SettingsBLL.GetDoctorSettings(Session("DoCode"))
+            _objHospitalSetup = _SettingsBLL.GetHospitalSettings()
             Dim ListCEED As New List(Of CeedDto)
             Dim Res_Status As String = "0"
             Dim strFilename As String = ""
@@ -50,7 +50,6 @@ Partial Class EMR_Investigation
             Dim CEED_status As Integer = -1
             Dim eAuthLink As String = ""
             Dim DisPositionflag As String = ""
-            Dim _SettingsBLL As New Cylaza.Mediware.CAS.Domain.SettingsBLL
             Dim dsSetting As New DataTable
             Dim claimResponse As Boolean = False
             Dim InsuredAmount As String = ""
@@ -474,7 +473,7 @@ Partial Class EMR_Investigation
 
             If dpSelect.SelectedIndex = 0 Then
                 objComment.Priority = "L"
-            ElseIf dpSelect.SelectedIndex = "1" Then
+            ElseIf dpSelect.SelectedIndex = 1 Then
                 objComment.Priority = "H"
             End If
 

@@ -20,9 +20,8 @@ Partial Class EMR_Investigation
 
             objGenFun.CheckSession()
             hospitalSettingsDto = OBllsettings.GetHospitalSettings()
-            _decimalCount = Convert.ToDecimal(hospitalSettingsDto.HospitalDecimal)
+            _decimalCount = hospitalSettingsDto.HospitalDecimal
             hdnDecimalVal.Value = _decimalCount
-            Dim OBllSettings1 As New Cylaza.Mediware.CAS.Domain.SettingsBLL
             If CheckPrintRights() = False Then
                 RunScript("$('#btnShowPrint').css('display', 'none');", True)
             End If
@@ -94,7 +93,7 @@ Partial Class EMR_Investigation
                 LoadInvestigations()
                 hdnICDProMapBool.Value = False
 
-                If OBllSettings1.GetDoctorSettings(Request.Item("docode")).ShowProcViaICD Then
+                If OBllsettings.GetDoctorSettings(Request.Item("docode")).ShowProcViaICD Then
                     hdnSetICDMapping.Value = "Y"
                     divLegendICDMap.Visible = True
                 Else
@@ -154,7 +153,7 @@ Partial Class EMR_Investigation
                 End If
             End If
 
-            If OBllSettings1.GetDoctorSettings(Request.Item("docode")).EnableProcRateEditing Then
+            If OBllsettings.GetDoctorSettings(Request.Item("docode")).EnableProcRateEditing Then
                 hdnShowHideRateField.Value = "Y"
                 objGenFun.RunScript(Me, "ShowHideGridItemRate();", True)
             Else
@@ -200,13 +199,10 @@ Partial Class EMR_Investigation
         Dim objCeed As New Cylaza.Mediware.CAS.Domain.CeedBLL
         Dim RespDt As New DataTable
         Dim _genFun As New GenFunction
-        Dim Response, header, visitNo, ptno, doCode As String
+        Dim header, visitNo, ptno, doCode As String
         Dim Sl As Integer
         Try
-            visitNo = ""
-            ptno = ""
-            doCode = ""
-            Sl = "1"
+            Sl = 1
             visitNo = paramData("visitNo").Trim
             ptno = paramData("ptno").Trim
             doCode = paramData("doCode").Trim
@@ -228,12 +224,10 @@ Partial Class EMR_Investigation
                     Sl = Sl + 1
                 Next
                 header = header & "</tbody></table>"
-                Response = header
             Else
                 header = "No response found."
-                Response = header
             End If
-            Return Response
+            Return header
         Catch ex As Exception
             Dim objGen As New GenFunction
             objGen.AddToLogFile("Method : " + System.Reflection.MethodInfo.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
