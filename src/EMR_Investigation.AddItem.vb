@@ -524,7 +524,7 @@ Partial Class EMR_Investigation
                     ' A Type of 1 or 2 focuses Remarks. Anything else, including a missing value
                     ' (Val gives 0), focuses and selects Qty of the new row.
                     Select Case Val(Request("Type"))
-                        Case 1, 2
+                        Case InvestigationDto.InvestigationType.Pathology, InvestigationDto.InvestigationType.Radiology
                             grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
                         Case Else
                             grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()

@@ -380,7 +380,7 @@ Partial Class EMR_Investigation
 
 
             If grdItem.Rows.Count > 0 Then
-                If dblType = 1 OrElse dblType = 2 Then
+                If dblType = InvestigationDto.InvestigationType.Pathology OrElse dblType = InvestigationDto.InvestigationType.Radiology Then
                     grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtRemarks").Focus()
                 Else
                     grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").Focus()

@@ -237,20 +237,20 @@ Partial Class EMR_Investigation
     Private Sub SetScreen(ByVal InvType As Cylaza.Mediware.CAS.Core.InvestigationDto.InvestigationType)
         Try
             Select Case InvType
-                Case 1
-                    LoadItems(1)
+                Case InvestigationDto.InvestigationType.Pathology
+                    LoadItems(InvestigationDto.InvestigationType.Pathology)
                     rbtnlType.SelectedValue = "1"
-                Case 2
-                    LoadItems(2)
+                Case InvestigationDto.InvestigationType.Radiology
+                    LoadItems(InvestigationDto.InvestigationType.Radiology)
                     rbtnlType.SelectedValue = "2"
-                Case 3
-                    LoadItems(3)
+                Case InvestigationDto.InvestigationType.ECG
+                    LoadItems(InvestigationDto.InvestigationType.ECG)
                     rbtnlType.SelectedValue = "3"
-                Case 4
-                    LoadItems(4)
+                Case InvestigationDto.InvestigationType.Procedure
+                    LoadItems(InvestigationDto.InvestigationType.Procedure)
                     rbtnlType.SelectedValue = "4"
-                Case 0
-                    LoadItems(0)
+                Case InvestigationDto.InvestigationType.All
+                    LoadItems(InvestigationDto.InvestigationType.All)
                     rbtnlType.SelectedValue = "0"
                 Case Else
             End Select
