@@ -73,12 +73,12 @@ Partial Class EMR_Investigation
                             ' ICDs have any procedure mapping at all. Only then is the chosen code
                             ' tested, so a diagnosis with no mappings never raises the alert.
                             If ObjManageDiagBll.CheckIfProcMappedToICD(strSelICDCode, "", True) = True Then
-                                Dim NotExists As Boolean = ObjManageDiagBll.CheckIfProcMappedToICD(strSelICDCode, e.CommandArgument.ToString().Trim(), False)
+                                Dim IsMapped As Boolean = ObjManageDiagBll.CheckIfProcMappedToICD(strSelICDCode, e.CommandArgument.ToString().Trim(), False)
 
                                 ' The alert is raised when the second call returns False. The
                                 ' sender and event args go into session, and the handler leaves
                                 ' before the grid is rebuilt, so nothing is added on this pass.
-                                If NotExists = False Then
+                                If IsMapped = False Then
                                     Session("GridSelSender") = sender
                                     Session("GridSelEventArg") = e
                                     pICDMapAlertMessage.InnerText = "The selected procedure is not mapped to patient's current diagnosed ICD's. Do you want to add the procedure?"
@@ -424,7 +424,7 @@ Partial Class EMR_Investigation
                     ' PDN_REPEATDURATION, or a null Billdate, skips the check.
                     If Val(CType(grdSelectRow.FindControl("hdnDuration"), HtmlInputHidden).Value) > 0 Then
                         Dim dttestdetails As New DataTable
-                        Dim BillDateandTime As New DateTime
+                        Dim NowDateandTime As New DateTime
                         Dim Msgforinvestigation As String = ""
                         dttestdetails = ObjInvsBll.CheckProcedureTimePeriod(CType(e.CommandArgument, String), Request("DoCode"), Request("Pt_No"), "", "")
 
@@ -438,15 +438,15 @@ Partial Class EMR_Investigation
                                     ' clears the field on both server and client and lets the add
                                     ' go on.
                                     If hdntimeperiod.Value = "" Then
-                                        Dim Consultdate As Date = Nothing
+                                        Dim BillDate As Date = Nothing
                                         ' Both times go through the same "dd/MM/yyyy hh:mm:ss tt"
                                         ' text form, so they compare at whole-second precision. A
                                         ' bill 3.5 days ago with a repeat duration of 7 gives
                                         ' datediff 3.5, below 7, so the dialog is shown.
                                         ' Fractional days count, so 6.9 still warns.
-                                        clsGenFun.ConvertToDate(Date.Now.ToString("dd/MM/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture), BillDateandTime, "dd/MM/yyyy hh:mm:ss tt")
-                                        clsGenFun.ConvertToDate(dttestdetails.Rows(0)("BillDate"), Consultdate, "dd/MM/yyyy hh:mm:ss tt")
-                                        Dim TimeDifference As TimeSpan = BillDateandTime - Consultdate
+                                        clsGenFun.ConvertToDate(Date.Now.ToString("dd/MM/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture), NowDateandTime, "dd/MM/yyyy hh:mm:ss tt")
+                                        clsGenFun.ConvertToDate(dttestdetails.Rows(0)("BillDate"), BillDate, "dd/MM/yyyy hh:mm:ss tt")
+                                        Dim TimeDifference As TimeSpan = NowDateandTime - BillDate
                                         Dim datediff As Double
                                         datediff = TimeDifference.TotalDays
                                         If datediff < dttestdetails.Rows(0)("PDN_REPEATDURATION") Then
@@ -456,7 +456,7 @@ Partial Class EMR_Investigation
                                             ' JavaScript-encoded for the single-quoted literal.
                                             Msgforinvestigation = Msgforinvestigation & "<span style=""display: inline-block;width: 110px;float: left;"">Procedure</span><span style=""padding-right: 6px;float: left;"">:</span><div style=""width:79%;display:inline-block;""><b>" & HtmlText(dttestdetails.Rows(0)("PDC_DESC")) & "</b></div></br>"
                                             Msgforinvestigation = Msgforinvestigation & "<span style=""display: inline-block;width: 110px;"">Test duration</span><span style=""padding-right: 6px;;"">:</span><b>" & HtmlText(dttestdetails.Rows(0)("PDN_REPEATDURATION")) & " days</b></br>"
-                                            Msgforinvestigation = Msgforinvestigation & "<span style=""display: inline-block;width: 110px;"">Result entered on</span><span style=""padding-right: 6px;"">:</span><b>" & clsGenFun.GetDateString(Consultdate, "dd/MM/yyyy hh:mm:ss tt") & "</b></br>"
+                                            Msgforinvestigation = Msgforinvestigation & "<span style=""display: inline-block;width: 110px;"">Result entered on</span><span style=""padding-right: 6px;"">:</span><b>" & clsGenFun.GetDateString(BillDate, "dd/MM/yyyy hh:mm:ss tt") & "</b></br>"
                                             Msgforinvestigation = Msgforinvestigation & "<h4>Are you sure to continue with same procedure?</h4>"
                                             clsGenFun.RunScript(Me, " $('#divconfirmation').html('" + HttpUtility.JavaScriptStringEncode(Msgforinvestigation) + "');ShowDialogforTestperiod('" + HttpUtility.JavaScriptStringEncode(e.CommandArgument.ToString()) + "');", False)
                                             Exit Sub
@@ -531,7 +531,7 @@ Partial Class EMR_Investigation
                             RunScript("$('#" & grdItem.Rows(grdItem.Rows.Count - 1).FindControl("txtQty").ClientID & "').select();", False)
                     End Select
 
-                    CreditStaus = "Y"
+                    CreditStatus = "Y"
                     CheckCreditLimit()
                     CheckRemarksrequired()
 

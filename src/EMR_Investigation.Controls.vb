@@ -148,7 +148,7 @@ Partial Public Class EMR_Investigation
     ''' Class-level Dim fields are Private, and a new page instance is created for each request.
     ''' These values start fresh on every postback unless code reloads them.
     ''' </summary>
-    Dim CreditStaus As String = ""
+    Dim CreditStatus As String = ""
     ''' <summary>
     ''' Defaults to 0 until code on the page sets it.
     ''' </summary>

@@ -303,11 +303,11 @@ Partial Class EMR_Investigation
 
             dtNNullPdCode = oDetBLL.CheckNNullPdCode(sPdCode, sHoCode)
             If dtNNullPdCode.Rows.Count > 0 Then
-                Dim sPdcJetEdit As String
+                Dim sPdcRateEdit As String
                 If IsDBNull(dtNNullPdCode.Rows(0)("PDC_RATEDIT")) Then
-                    sPdcJetEdit = ""
+                    sPdcRateEdit = ""
                 Else
-                    sPdcJetEdit = dtNNullPdCode.Rows(0)("PDC_RATEDIT")
+                    sPdcRateEdit = dtNNullPdCode.Rows(0)("PDC_RATEDIT")
                 End If
 
                 If IsDBNull(dtNNullPdCode.Rows(0)("PDN_RATE")) Then
@@ -316,11 +316,11 @@ Partial Class EMR_Investigation
                     hdnActualRate.Value = dtNNullPdCode.Rows(0)("PDN_RATE")
                 End If
 
-                If sPdcJetEdit = "Y" Then
+                If sPdcRateEdit = "Y" Then
                     Return False
-                ElseIf sPdcJetEdit = "N" Then
+                ElseIf sPdcRateEdit = "N" Then
                     Return True
-                ElseIf sPdcJetEdit = "" Then
+                ElseIf sPdcRateEdit = "" Then
                     Return True
                 End If
             Else

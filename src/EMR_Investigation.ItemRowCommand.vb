@@ -25,7 +25,7 @@ Partial Class EMR_Investigation
         Dim BilledStatus As String
         Dim idx, dt As Integer
         Dim arg As String
-        Dim DecimalCnt As String
+        Dim ProCount As String
         Dim DTGItem As DataTable
         Dim procedureCode As String
         Dim dtPro As DataTable
@@ -285,20 +285,20 @@ Partial Class EMR_Investigation
                         If dtItem.Select("Status <>'Removed'").Count > 0 Then
 
                             ' CopyToDataTable throws on an empty row array, which is why the count
-                            ' is checked first. Here the copy always has rows, so DecimalCnt is
+                            ' is checked first. Here the copy always has rows, so ProCount is
                             ' that count as text. Five rows with one marked "Removed" send 4 to
                             ' the footer.
                             DTGItem = dtItem.Select("Status <>'Removed'").CopyToDataTable()
                             If DTGItem.Rows.Count > 0 Then
-                                DecimalCnt = DTGItem.Rows.Count
+                                ProCount = DTGItem.Rows.Count
                             Else
-                                DecimalCnt = "0"
+                                ProCount = "0"
                             End If
 
-                            RunScript("$('#lblProCount').text('" + DecimalCnt + "');", False)
+                            RunScript("$('#lblProCount').text('" + ProCount + "');", False)
                         Else
-                            DecimalCnt = "0"
-                            RunScript("$('#lblProCount').text('" + DecimalCnt + "');", False)
+                            ProCount = "0"
+                            RunScript("$('#lblProCount').text('" + ProCount + "');", False)
                         End If
                     Else
                         RunScript("$('#lblProCount').text('0');", False)

@@ -212,10 +212,10 @@ Partial Class EMR_Investigation
                 txtQty = CType(e.Row.FindControl("txtQty"), HtmlInputText)
                 txtBilledStatus = CType(e.Row.FindControl("txtBilledStatus"), HtmlInputHidden)
 
-                Dim HoCode As String
+                Dim strExcludeLimit As String
                 Dim dtCategDict As DataTable
                 Dim bllCateg As BillingBLL
-                HoCode = "N"
+                strExcludeLimit = "N"
 
                 hdnStatus = CType(e.Row.FindControl("hdnStatus"), HtmlInputHidden)
 
@@ -262,15 +262,15 @@ Partial Class EMR_Investigation
                         If Not String.IsNullOrEmpty(Val(txtSchemeAmount.Value) <> 0 AndAlso Val(txtQty.Value) <> 0) Then
                             dtCategDict = New DataTable()
                             bllCateg = New BillingBLL()
-                            ' HoCode goes back to "N" on every row. Only a returned
+                            ' strExcludeLimit goes back to "N" on every row. Only a returned
                             ' INC_EXCLUDELIMIT other than "N" keeps this row out of the insurance
                             ' amount. When no row is returned, the row is counted.
                             dtCategDict = bllCateg.GetCoperBasedOnCategory(HdnInsSlNo.Value, pdCode)
                             If dtCategDict.Rows.Count > 0 Then
-                                HoCode = dtCategDict.Rows(0)("INC_EXCLUDELIMIT")
+                                strExcludeLimit = dtCategDict.Rows(0)("INC_EXCLUDELIMIT")
                             End If
 
-                            If HoCode = "N" Then
+                            If strExcludeLimit = "N" Then
 
                                 If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
                                 ' Insurance amount is qty × rate with no tax, unlike the billed

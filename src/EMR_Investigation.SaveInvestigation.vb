@@ -22,19 +22,19 @@ Partial Class EMR_Investigation
             Dim objGen As New GenFunction
             Dim _OpConsultBLL As New OpConsultBLL
             Dim InsClaimFormStatus As String = ""
-            Dim dtDoctorSettings As New DoctorSettingsDto
+            Dim objDoctorSettings As New DoctorSettingsDto
             Dim _SettingsBLL As New Cylaza.Mediware.CAS.Domain.SettingsBLL
             Dim _objHospitalSetup As New HospitalSettingsDto
             Dim dtObjs As New PathologyDTO
 
-            dtDoctorSettings = _SettingsBLL.GetDoctorSettings(Session("DoCode"))
+            objDoctorSettings = _SettingsBLL.GetDoctorSettings(Session("DoCode"))
             _objHospitalSetup = _SettingsBLL.GetHospitalSettings()
             Dim ListCEED As New List(Of CeedDto)
             Dim Res_Status As String = "0"
             Dim strFilename As String = ""
             Dim hospitaldto As New HospitalDto
-            Dim InsuredCl12Ser As String = ""
-            Dim hdnsubErrorDesc As String = ""
+            Dim eAuthGeneratedID As String = ""
+            Dim subErrorDesc As String = ""
             Dim _CEEDBLL As New Cylaza.Mediware.CAS.Domain.CeedBLL
             Dim xmlCEED As String = ""
             Dim strdirectory As String = ""
@@ -57,7 +57,7 @@ Partial Class EMR_Investigation
             Dim _VisitBLL As New VisitBLL
             Dim ValidationStatus As Integer = 0
             Dim CheckBlock As String = ""
-            Dim eAuthCount As String = ""
+            Dim EditedActivities As String = ""
             Dim highPriority As Boolean = False
             Dim isInsured As Boolean
 
@@ -428,10 +428,10 @@ Partial Class EMR_Investigation
                 End If
 
                 Dim InsClaimMsg As String = "Attach Inurance Form"
-                If dtDoctorSettings.ClaimFormAttach = "Y" And Not InsClaimFormStatus = "N" Then
+                If objDoctorSettings.ClaimFormAttach = "Y" And Not InsClaimFormStatus = "N" Then
                     If (CType(grdItem.Rows(iIndex).FindControl("hdnStatus"), HtmlInputHidden).Value <> "Removed") Then
                         If Not _OpConsultBLL.GetInsClaimFormStatus(Request("pt_no"), Request("VisitNo"), Request("DoCode")) Then
-                            If (CType(grdItem.Rows(iIndex).FindControl("txtScheme"), HtmlInputHidden).Value = "I") Or (CType(grdItem.Rows(iIndex).FindControl("txtApprovalStatus"), HtmlInputHidden).Value = "Y") Or CreditStaus = "Y" Then
+                            If (CType(grdItem.Rows(iIndex).FindControl("txtScheme"), HtmlInputHidden).Value = "I") Or (CType(grdItem.Rows(iIndex).FindControl("txtApprovalStatus"), HtmlInputHidden).Value = "Y") Or CreditStatus = "Y" Then
                                 If confirm_value.Value = "" Then
                                     InsClaimMsg = "<br />Do you want to attach claim form before ordering?"
                                     divconfirmInsFile.InnerText = InsClaimMsg
@@ -612,9 +612,9 @@ Partial Class EMR_Investigation
                                             Dim actid As String = node4("ID").InnerXml
 
                                             If i = 0 Then
-                                                eAuthCount = actid & "$"
+                                                EditedActivities = actid & "$"
                                             Else
-                                                eAuthCount = eAuthCount & actid & "$"
+                                                EditedActivities = EditedActivities & actid & "$"
                                             End If
 
                                             i = i + 1
@@ -630,17 +630,17 @@ Partial Class EMR_Investigation
                                         End If
                                     Next
 
-                                    Dim strWinsoftCode As String = Right(node3("Comment").InnerXml, Len(node3("Comment").InnerXml) - InStr(node3("Comment").InnerXml, ":")).Replace(",", "','")
-                                    Dim strWinsoftComment As String = Left((node3("Comment").InnerXml), InStr(node3("Comment").InnerXml, ":")).Replace(",", "','")
+                                    Dim strSuggestedCodes As String = Right(node3("Comment").InnerXml, Len(node3("Comment").InnerXml) - InStr(node3("Comment").InnerXml, ":")).Replace(",", "','")
+                                    Dim strEditComment As String = Left((node3("Comment").InnerXml), InStr(node3("Comment").InnerXml, ":")).Replace(",", "','")
 
-                                    strWinsoftCode = strWinsoftCode.Replace(" ", "")
-                                    stremc &= strWinsoftComment
+                                    strSuggestedCodes = strSuggestedCodes.Replace(" ", "")
+                                    stremc &= strEditComment
 
-                                    Dim Datable As New DataTable
-                                    If strWinsoftCode <> "" Then
-                                        Datable = _CEEDBLL.LoadSuggestedDiagnosis(strWinsoftCode)
-                                        If Datable.Rows.Count > 0 Then
-                                            stremc &= Datable.Rows(0)("CodeDesc") & vbNewLine
+                                    Dim dtSuggestedDiagnosis As New DataTable
+                                    If strSuggestedCodes <> "" Then
+                                        dtSuggestedDiagnosis = _CEEDBLL.LoadSuggestedDiagnosis(strSuggestedCodes)
+                                        If dtSuggestedDiagnosis.Rows.Count > 0 Then
+                                            stremc &= dtSuggestedDiagnosis.Rows(0)("CodeDesc") & vbNewLine
                                         Else
 
                                             stremc &= node3("Comment").InnerXml & vbNewLine
@@ -682,17 +682,17 @@ Partial Class EMR_Investigation
 
                                     Next
 
-                                    Dim strWinsoftCode As String = Right(node1("Comment").InnerXml, Len(node1("Comment").InnerXml) - InStr(node1("Comment").InnerXml, ":")).Replace(",", "','")
-                                    Dim strWinsoftComment As String = Left((node1("Comment").InnerXml), InStr(node1("Comment").InnerXml, ":")).Replace(",", "','")
+                                    Dim strSuggestedCodes As String = Right(node1("Comment").InnerXml, Len(node1("Comment").InnerXml) - InStr(node1("Comment").InnerXml, ":")).Replace(",", "','")
+                                    Dim strEditComment As String = Left((node1("Comment").InnerXml), InStr(node1("Comment").InnerXml, ":")).Replace(",", "','")
 
-                                    strWinsoftCode = strWinsoftCode.Replace(" ", "")
-                                    stremc &= strWinsoftComment
+                                    strSuggestedCodes = strSuggestedCodes.Replace(" ", "")
+                                    stremc &= strEditComment
 
-                                    Dim Datable As New DataTable
-                                    If strWinsoftCode <> "" Then
-                                        Datable = _CEEDBLL.LoadSuggestedDiagnosis(strWinsoftCode)
-                                        If Datable.Rows.Count > 0 Then
-                                            stremc &= Datable.Rows(0)("CodeDesc") & vbNewLine
+                                    Dim dtSuggestedDiagnosis As New DataTable
+                                    If strSuggestedCodes <> "" Then
+                                        dtSuggestedDiagnosis = _CEEDBLL.LoadSuggestedDiagnosis(strSuggestedCodes)
+                                        If dtSuggestedDiagnosis.Rows.Count > 0 Then
+                                            stremc &= dtSuggestedDiagnosis.Rows(0)("CodeDesc") & vbNewLine
                                         Else
                                             stremc &= node1("Comment").InnerXml & vbNewLine
                                         End If
@@ -747,7 +747,7 @@ Partial Class EMR_Investigation
                     _InvestigationBLL.Save(lstInvestigations, objComment, _objHospitalSetup.EnableInvgstRequest, txtComment.Value, Session("HoCode"), "")
                 Else
                     If ViewState("PrevComment") <> "" Then
-                        Dim orders() As String = eAuthCount.Split("$"c)
+                        Dim orders() As String = EditedActivities.Split("$"c)
                         For ordercnt As Integer = 0 To orders.Length - 1
                             For intrw As Integer = 0 To grdItem.Rows.Count - 1
                                 Dim drvisibility As Boolean = Not grdItem.Rows(intrw).Visible
@@ -837,15 +837,15 @@ Partial Class EMR_Investigation
                     strFilename = strFilepath
                     objComment.eAuthFileName = strFilename
                     objAuthResponse = _OpConsultBLL.GetOpConsultation(Request("VisitNo"), Request("pt_no"), Request("DoCode"), "N")
-                    xmlCEED = _CEEDBLL.Generate_eAuthorization(Request("pt_no"), Request("VisitNo"), Request("DoCode"), ListCEED, objAuthResponse, hospitaldto, False, DisPositionflag, InsuredCl12Ser, strFilepath, "", Nothing, Nothing, "", False)
-                    objAuthResponse.eAuthID = InsuredCl12Ser
+                    xmlCEED = _CEEDBLL.Generate_eAuthorization(Request("pt_no"), Request("VisitNo"), Request("DoCode"), ListCEED, objAuthResponse, hospitaldto, False, DisPositionflag, eAuthGeneratedID, strFilepath, "", Nothing, Nothing, "", False)
+                    objAuthResponse.eAuthID = eAuthGeneratedID
 
                     Dim response() As Byte = Nothing
-                    Dim resultresponse As Byte()
-                    resultresponse = System.Text.Encoding.ASCII.GetBytes(xmlCEED)
+                    Dim FileByte As Byte()
+                    FileByte = System.Text.Encoding.ASCII.GetBytes(xmlCEED)
                     Dim eAuthWebService As New eAuthorization.ValidateTransactionsSoapClient("ValidateTransactionsSoap1", eAuthLink)
 
-                    CEED_status = eAuthWebService.UploadTransaction(eAuthLoginName, eAuthLoginPwd, resultresponse, strFilename, sxml, response)
+                    CEED_status = eAuthWebService.UploadTransaction(eAuthLoginName, eAuthLoginPwd, FileByte, strFilename, sxml, response)
 
                     strdirectory = Server.MapPath("..") & "\XML\"
 
@@ -853,23 +853,23 @@ Partial Class EMR_Investigation
                     If Not IsNothing(response) Then
                         IO.File.AppendAllText(strdirectory & "eAuthError" & Format(Now, "dd-MM-yyyy HH-mm-ss") & ".xml", System.Text.Encoding.ASCII.GetString(response))
                         Dim errorLines() As String = System.Text.Encoding.ASCII.GetString(response).Split(ControlChars.Cr)
-                        hdnsubErrorDesc &= "<br/><div class=""ErrorInnerMsg EnableSelection"">"
+                        subErrorDesc &= "<br/><div class=""ErrorInnerMsg EnableSelection"">"
                         For iErr As Integer = 1 To errorLines.Length - 1
                             If errorLines(iErr).Length > 0 Then
 
                                 Dim ErrSplit() As String = errorLines(iErr).Split(","c)
                                 If ErrSplit.Length >= 7 Then
-                                    hdnsubErrorDesc = hdnsubErrorDesc & "<b>" & iErr & "</b>. " & ErrSplit(2) & " > " & ErrSplit(3) & " > " & ErrSplit(6) & "<br/>"
+                                    subErrorDesc = subErrorDesc & "<b>" & iErr & "</b>. " & ErrSplit(2) & " > " & ErrSplit(3) & " > " & ErrSplit(6) & "<br/>"
                                 End If
                             End If
                         Next
-                        hdnsubErrorDesc &= "</div>"
+                        subErrorDesc &= "</div>"
                     End If
 
                     _InvestigationBLL.UpdateAuthorizationID(objAuthResponse, True)
                     If sxml <> "" Then
                         objGen.RunScript(Me, "$('#btnCeed').text('DHPO Response');", True)
-                        _CEEDBLL.SaveCEEDLog(objComment, sxml & hdnsubErrorDesc)
+                        _CEEDBLL.SaveCEEDLog(objComment, sxml & subErrorDesc)
                     End If
                 End If
             End If
@@ -898,8 +898,8 @@ Partial Class EMR_Investigation
             RunScript("setminimumDate();" & "$('#divPathologyExam').hide();$('#divOverlayAdvice').hide();$('#hdnDraft').val('N');", False)
             Return True
         Catch ex As Exception
-            Dim _combonew As New GenFunction
-            _combonew.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim genFun As New GenFunction
+            genFun.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Save Investigation');", False)
             Return False
         Finally
