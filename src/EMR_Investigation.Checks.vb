@@ -9,10 +9,6 @@ Imports Cylaza.Mediware.CAS.Utility.Framework
 Partial Class EMR_Investigation
     Inherits System.Web.UI.Page
 
-#Region " Controls "
-
-#End Region
-
 
     Private Sub DisableControls()
         Try

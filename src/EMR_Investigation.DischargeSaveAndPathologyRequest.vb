@@ -37,10 +37,8 @@ Partial Class EMR_Investigation
                 hdnChanged.Value = "0"
                 Return False
             End If
-            dtReviewinvestigation = New DataTable
             dtReviewinvestigation = _InvestBLL.LoadDischargeInvgst(Request("IPNo"), Request("DoCode"))
             For i As Integer = 0 To grdItem.Rows.Count - 1
-#Region "Test"
                 Dim objItemReviewDto As New InvestigationDto
                 Dim status As String = "N"
                 Dim ApprovalStatus As String = "NotApproved"
@@ -167,8 +165,7 @@ Partial Class EMR_Investigation
                         RunScript("setDatePicker();", False)
                         Return False
                     End If
-                oInvesList.Add(objItemReviewDto)
-#End Region
+                    oInvesList.Add(objItemReviewDto)
                 End If
             Next
             dischargeinvdto.DoCode = Request("DoCode")
