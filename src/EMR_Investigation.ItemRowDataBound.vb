@@ -230,27 +230,23 @@ Partial Class EMR_Investigation
                         ' tax) to the billed label left by the rows bound before it. Example: 2 ×
                         ' (150 + 10) adds 320, rounded to _decimalCount places. Removed rows add
                         ' nothing.
-                        If Not String.IsNullOrEmpty(Val(lblBilledAmt.Text) <> 0 AndAlso Val(txtQty.Value) <> 0) Then
-                            If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
-                            ' Empty rate and quantity are set to "0" here, before the insurance
-                            ' step below reads them with CDbl, so a blank field counts as zero
-                            ' rather than throwing.
-                            If txtCheckRate.Value.Trim = "" Then txtCheckRate.Value = "0"
-                            If txtQty.Value.Trim = "" Then txtQty.Value = "0"
-                            lblBilledAmt.Text = FormatNumber(CDbl(lblBilledAmt.Text) + (CDbl(txtQty.Value) * (Val(txtCheckRate.Value) + Val(CType(e.Row.FindControl("hdnSelectedTaxAmount"), HtmlInputHidden).Value))), _decimalCount)
-                        End If
+                        If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
+                        ' Empty rate and quantity are set to "0" here, before the insurance
+                        ' step below reads them with CDbl, so a blank field counts as zero
+                        ' rather than throwing.
+                        If txtCheckRate.Value.Trim = "" Then txtCheckRate.Value = "0"
+                        If txtQty.Value.Trim = "" Then txtQty.Value = "0"
+                        lblBilledAmt.Text = FormatNumber(CDbl(lblBilledAmt.Text) + (CDbl(txtQty.Value) * (Val(txtCheckRate.Value) + Val(CType(e.Row.FindControl("hdnSelectedTaxAmount"), HtmlInputHidden).Value))), _decimalCount)
                     Else
                         Dim txtCheckRate As HtmlInputText
                         txtCheckRate = CType(e.Row.FindControl("txtRate"), HtmlInputText)
 
                         ' Unbilled rows build up the same way as billed rows, with tax included
                         ' per unit, into lblUnbilledAmt.
-                        If Not String.IsNullOrEmpty(Val(lblUnbilledAmt.Text) <> 0 AndAlso Val(txtQty.Value) <> 0) Then
-                            If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
-                            If txtCheckRate.Value.Trim = "" Then txtCheckRate.Value = "0"
-                            If txtQty.Value.Trim = "" Then txtQty.Value = "0"
-                            lblUnbilledAmt.Text = FormatNumber(CDbl(lblUnbilledAmt.Text) + (CDbl(txtQty.Value) * (Val(txtCheckRate.Value) + Val(CType(e.Row.FindControl("hdnSelectedTaxAmount"), HtmlInputHidden).Value))), _decimalCount)
-                        End If
+                        If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
+                        If txtCheckRate.Value.Trim = "" Then txtCheckRate.Value = "0"
+                        If txtQty.Value.Trim = "" Then txtQty.Value = "0"
+                        lblUnbilledAmt.Text = FormatNumber(CDbl(lblUnbilledAmt.Text) + (CDbl(txtQty.Value) * (Val(txtCheckRate.Value) + Val(CType(e.Row.FindControl("hdnSelectedTaxAmount"), HtmlInputHidden).Value))), _decimalCount)
 
                     End If
 
@@ -259,69 +255,53 @@ Partial Class EMR_Investigation
 
                         txtSchemeRate = CType(e.Row.FindControl("txtRate"), HtmlInputText)
 
-                        If Not String.IsNullOrEmpty(Val(txtSchemeAmount.Value) <> 0 AndAlso Val(txtQty.Value) <> 0) Then
-                            dtCategDict = New DataTable()
-                            bllCateg = New BillingBLL()
-                            ' strExcludeLimit goes back to "N" on every row. Only a returned
-                            ' INC_EXCLUDELIMIT other than "N" keeps this row out of the insurance
-                            ' amount. When no row is returned, the row is counted.
-                            dtCategDict = bllCateg.GetCoperBasedOnCategory(HdnInsSlNo.Value, pdCode)
-                            If dtCategDict.Rows.Count > 0 Then
-                                strExcludeLimit = dtCategDict.Rows(0)("INC_EXCLUDELIMIT")
-                            End If
+                        bllCateg = New BillingBLL()
+                        ' strExcludeLimit goes back to "N" on every row. Only a returned
+                        ' INC_EXCLUDELIMIT other than "N" keeps this row out of the insurance
+                        ' amount. When no row is returned, the row is counted.
+                        dtCategDict = bllCateg.GetCoperBasedOnCategory(HdnInsSlNo.Value, pdCode)
+                        If dtCategDict.Rows.Count > 0 Then
+                            strExcludeLimit = dtCategDict.Rows(0)("INC_EXCLUDELIMIT")
+                        End If
 
-                            If strExcludeLimit = "N" Then
+                        If strExcludeLimit = "N" Then
 
-                                If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
-                                ' Insurance amount is qty × rate with no tax, unlike the billed
-                                ' and unbilled sums. Example: 3 × 200 adds 600.
-                                txtSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmount.Value) + (CDbl(txtQty.Value) * CDbl(txtSchemeRate.Value)), _decimalCount)
-                            End If
-
+                            If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
+                            ' Insurance amount is qty × rate with no tax, unlike the billed
+                            ' and unbilled sums. Example: 3 × 200 adds 600.
+                            txtSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmount.Value) + (CDbl(txtQty.Value) * CDbl(txtSchemeRate.Value)), _decimalCount)
                         End If
 
                     End If
 
                     ' Each grand total is rebuilt from the "other" amount plus the running sum on
                     ' every row, so the value set while binding the last row is the one shown.
-                    If Not String.IsNullOrEmpty(Val(txtUnbAmtOther.Value) <> 0 AndAlso Val(lblUnbilledAmt.Text) <> 0) Then
-                        If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
-                        If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
-                        lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
-                    End If
+                    If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
+                    If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
+                    lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
 
-                    If Not String.IsNullOrEmpty(Val(txtBilledAmtOther.Value) <> 0 AndAlso Val(lblBilledAmt.Text) <> 0) Then
-                        If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
-                        If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
-                        lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
-                    End If
+                    If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
+                    If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
+                    lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
 
-                    If Not String.IsNullOrEmpty(Val(txtSchemeAmtOther.Value) <> 0 AndAlso Val(txtSchemeAmount.Value) <> 0) Then
-                        If txtSchemeAmtOther.Value.Trim = "" Then txtSchemeAmtOther.Value = "0"
-                        If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
-                        txtTotalSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmtOther.Value) + CDbl(txtSchemeAmount.Value), _decimalCount)
-                    End If
+                    If txtSchemeAmtOther.Value.Trim = "" Then txtSchemeAmtOther.Value = "0"
+                    If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
+                    txtTotalSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmtOther.Value) + CDbl(txtSchemeAmount.Value), _decimalCount)
 
 
                 Else
 
-                    If Not String.IsNullOrEmpty(Val(txtUnbAmtOther.Value) <> 0 AndAlso Val(lblUnbilledAmt.Text) <> 0) Then
-                        If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
-                        If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
-                        lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
-                    End If
+                    If txtUnbAmtOther.Value.Trim = "" Then txtUnbAmtOther.Value = "0"
+                    If lblUnbilledAmt.Text.Trim = "" Then lblUnbilledAmt.Text = "0"
+                    lblTotalUnbilledAmt.Text = FormatNumber(CDbl(txtUnbAmtOther.Value) + CDbl(lblUnbilledAmt.Text), _decimalCount)
 
-                    If Not String.IsNullOrEmpty(Val(txtBilledAmtOther.Value) <> 0 AndAlso Val(lblBilledAmt.Text) <> 0) Then
-                        If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
-                        If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
-                        lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
-                    End If
+                    If txtBilledAmtOther.Value.Trim = "" Then txtBilledAmtOther.Value = "0"
+                    If lblBilledAmt.Text.Trim = "" Then lblBilledAmt.Text = "0"
+                    lblTotalBilledAmt.Text = FormatNumber(CDbl(txtBilledAmtOther.Value) + CDbl(lblBilledAmt.Text), _decimalCount)
 
-                    If Not String.IsNullOrEmpty(Val(txtSchemeAmtOther.Value) <> 0 AndAlso Val(txtSchemeAmount.Value) <> 0) Then
-                        If txtSchemeAmtOther.Value.Trim = "" Then txtSchemeAmtOther.Value = "0"
-                        If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
-                        txtTotalSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmtOther.Value) + CDbl(txtSchemeAmount.Value), _decimalCount)
-                    End If
+                    If txtSchemeAmtOther.Value.Trim = "" Then txtSchemeAmtOther.Value = "0"
+                    If txtSchemeAmount.Value.Trim = "" Then txtSchemeAmount.Value = "0"
+                    txtTotalSchemeAmount.Value = FormatNumber(CDbl(txtSchemeAmtOther.Value) + CDbl(txtSchemeAmount.Value), _decimalCount)
 
                 End If
 
