@@ -351,11 +351,7 @@ Partial Class EMR_Investigation
                     ' tomorrow instead.
                     If intCountfuture > 0 And intCnt > 0 And Not strDatefuture = "" Then
 
-                        If Not strDatefuture = Nothing Then
-                            clsGenFun.ConvertToDate(strDatefuture, dtConDate, "dd/MM/yyyy")
-                        Else
-                            dtConDate = Nothing
-                        End If
+                        clsGenFun.ConvertToDate(strDatefuture, dtConDate, "dd/MM/yyyy")
 
                         dtConDate = dtConDate.AddDays(1)
                         drNew("FUTUREDATE") = dtConDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
@@ -371,11 +367,9 @@ Partial Class EMR_Investigation
                         drNew("FUTUREDATE") = ""
                         drNew("IsFutureRequest") = "false"
                     End If
-                    If Not IsNothing(dtDataNew.Select("PdCode='" & e.CommandArgument & "' AND Future IS NULL AND status <> 'Removed'")) Then
-                        If dtDataNew.Select("PdCode='" & e.CommandArgument & "' AND Future IS NULL AND status <> 'Removed'").Count = 0 Then
-                            drNew("FUTUREDATE") = ""
-                            drNew("IsFutureRequest") = "false"
-                        End If
+                    If dtDataNew.Select("PdCode='" & e.CommandArgument & "' AND Future IS NULL AND status <> 'Removed'").Count = 0 Then
+                        drNew("FUTUREDATE") = ""
+                        drNew("IsFutureRequest") = "false"
                     End If
 
 

@@ -51,7 +51,6 @@ Partial Class EMR_Investigation
         Dim visitDate As Date = New Date()
         Dim InsuredAmount As String = ""
 
-        Dim aMatrix As String = ""
 
         Dim IsInsuredPatient As Boolean
         Dim VisitDto As New VisitDto
@@ -90,7 +89,7 @@ Partial Class EMR_Investigation
                 ' Val stops at the first non-numeric character, so commas are stripped first:
                 ' "1,250.50" plus an insured amount of "300" gives 1550.5, where Val("1,250.50")
                 ' alone would give 1.
-                Dim dblTotalCreditLimit As Double = Val(txtTotalSchemeAmount.Value.Replace(",", "")) + Val(InsuredAmount) + Val(aMatrix)
+                Dim dblTotalCreditLimit As Double = Val(txtTotalSchemeAmount.Value.Replace(",", "")) + Val(InsuredAmount)
 
                 ' A limit of zero or below never raises the warning, so a patient with no
                 ' configured limit is not flagged.

@@ -304,8 +304,6 @@ Partial Class EMR_Investigation
                             If Not objGen.ConvertToDate(invOrderDate, invstgtn.Orderdate, "dd/MM/yyyy hh:mm:ss tt") Then
                                 invstgtn.Orderdate = Nothing
                                 Throw New Exception("Invalid  Order Date")
-                            Else
-                                invstgtn.Orderdate = invstgtn.Orderdate
                             End If
                         End If
 
@@ -320,8 +318,6 @@ Partial Class EMR_Investigation
                             If Not objGen.ConvertToDate(invOrderDate, invstgtn.Orderdate, "dd/MM/yyyy hh:mm:ss tt") Then
                                 invstgtn.Orderdate = Nothing
                                 Throw New Exception("Invalid  Order Date")
-                            Else
-                                invstgtn.Orderdate = invstgtn.Orderdate
                             End If
                         End If
 
