@@ -94,7 +94,7 @@ Partial Class EMR_Investigation
 
 
                 If dtInvstgs.Select("PdCode='" & CType(grdItem.Rows(iIndex).FindControl("txtPdCode"), HtmlInputHidden).Value & "' and ItemSlno='" & Val(CType(grdItem.Rows(iIndex).FindControl("txtItemSlno"), HtmlInputHidden).Value) & "' and FutureDate= '" & CType(grdItem.Rows(iIndex).FindControl("txtfuturedate"), HtmlInputText).Value & "'").Length > 0 Then
-                    Dim drTemp As DataRow = dtInvstgs.Select("PdCode='" & CType(grdItem.Rows(iIndex).FindControl("txtPdCode"), HtmlInputHidden).Value.ToString() & "' and ItemSlno='" & Val(CType(grdItem.Rows(iIndex).FindControl("txtItemSlno"), HtmlInputHidden).Value) & "' and FutureDate= '" & CType(grdItem.Rows(iIndex).FindControl("txtfuturedate"), HtmlInputText).Value & "'").FirstOrDefault()
+                    Dim drTemp As DataRow = dtInvstgs.Select("PdCode='" & CType(grdItem.Rows(iIndex).FindControl("txtPdCode"), HtmlInputHidden).Value & "' and ItemSlno='" & Val(CType(grdItem.Rows(iIndex).FindControl("txtItemSlno"), HtmlInputHidden).Value) & "' and FutureDate= '" & CType(grdItem.Rows(iIndex).FindControl("txtfuturedate"), HtmlInputText).Value & "'").FirstOrDefault()
                     If drTemp("Billed") = "Y" Or drTemp("ApprovalStatus") <> "NotApproved" Then
                         sInvstBill = Convert.ToString(drTemp("Billed"))
                         sApproved = Convert.ToString(drTemp("ApprovalStatus"))
