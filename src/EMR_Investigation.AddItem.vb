@@ -153,8 +153,8 @@ Partial Class EMR_Investigation
                     dtDataNew.Columns.Add("pgc_OrderChecklist")
                     dtDataNew.Columns.Add("pgc_checklistmandat")
                     dtDataNew.Columns.Add("testGroup")
-                    Dim imgApproval As New HtmlControls.HtmlImage
-                    Dim imgBill As New HtmlControls.HtmlImage
+                    Dim imgApproval As HtmlControls.HtmlImage
+                    Dim imgBill As HtmlControls.HtmlImage
                     ' The grid is rebound from dtDataNew, so every existing row is copied from its
                     ' controls here. A control value not copied into a column is lost after
                     ' DataBind.

@@ -16,7 +16,7 @@ Partial Class EMR_Investigation
         ' buttons must therefore sit directly in a cell. Nested any deeper, this cast throws and
         ' the catch below shows the generic error.
         Dim currentRow As GridViewRow = CType(CType(e.CommandSource, Control).Parent.Parent, GridViewRow)
-        Dim hdnStatus As New HtmlControls.HtmlInputHidden
+        Dim hdnStatus As HtmlControls.HtmlInputHidden
         Dim ItemBLL As New InvestigationBLL
         Dim IPItemBLL As New IPInvestigationBLL
         Dim ltd As New DiagnosisBLL

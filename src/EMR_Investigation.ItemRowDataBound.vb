@@ -31,16 +31,16 @@ Partial Class EMR_Investigation
                     grdItem.Columns(13).Visible = False
                 End If
 
-                Dim hdnStatus As New HtmlInputHidden
+                Dim hdnStatus As HtmlInputHidden
                 hdnStatus = CType(e.Row.FindControl("hdnStatus"), HtmlInputHidden)
                 ' Removed rows stay in the grid and are bound, but are hidden from view.
                 If hdnStatus.Value = "Removed" Then
                     e.Row.Visible = False
                 End If
 
-                Dim hdnFutureRequest As New HtmlInputHidden
-                Dim txtFutureDate As New HtmlInputText
-                Dim hdnReqestedDate As New HtmlInputHidden
+                Dim hdnFutureRequest As HtmlInputHidden
+                Dim txtFutureDate As HtmlInputText
+                Dim hdnReqestedDate As HtmlInputHidden
                 Dim FutDate As DateTime
                 Dim ReqDate As DateTime
                 Dim objGenF As New GenFunction
@@ -92,11 +92,11 @@ Partial Class EMR_Investigation
                 End If
 
 
-                Dim txtQty As New HtmlInputText
-                Dim txtBilledStatus As New HtmlInputHidden
+                Dim txtQty As HtmlInputText
+                Dim txtBilledStatus As HtmlInputHidden
                 Dim rowBillingImage As HtmlImage
-                Dim rowApprovalImage As New HtmlImage
-                Dim rowInsuranceImage As New HtmlImage
+                Dim rowApprovalImage As HtmlImage
+                Dim rowInsuranceImage As HtmlImage
 
                 rowInsuranceImage = CType(e.Row.FindControl("imgInsurance"), HtmlImage)
 
@@ -310,8 +310,8 @@ Partial Class EMR_Investigation
                 ' data row. The last row bound decides it.
                 If Request("OrderFrom") = "INS" Then
                     grdItem.Columns(12).Visible = True
-                    Dim hdnScheme As New HtmlInputHidden
-                    Dim hdnApprovalRequired As New HtmlInputHidden
+                    Dim hdnScheme As HtmlInputHidden
+                    Dim hdnApprovalRequired As HtmlInputHidden
                     hdnScheme = CType(e.Row.FindControl("txtScheme"), HtmlInputHidden)
                     hdnApprovalRequired = CType(e.Row.FindControl("txtApprovalRequired"), HtmlInputHidden)
                     ' Insurance rows show the approval checkbox, ticked when approval was
